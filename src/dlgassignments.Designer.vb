@@ -1,0 +1,169 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgassignments
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.lstApps = New System.Windows.Forms.ListView()
+        Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader5 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.lblServiceType = New System.Windows.Forms.Label()
+        Me.lblfileshareid = New System.Windows.Forms.Label()
+        Me.lblos = New System.Windows.Forms.Label()
+        Me.lstusers = New System.Windows.Forms.ListView()
+        Me.ColumnHeader4 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader7 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader6 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.SuspendLayout()
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(627, 311)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'lstApps
+        '
+        Me.lstApps.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader5})
+        Me.lstApps.GridLines = True
+        Me.lstApps.Location = New System.Drawing.Point(9, 50)
+        Me.lstApps.Name = "lstApps"
+        Me.lstApps.Size = New System.Drawing.Size(685, 124)
+        Me.lstApps.TabIndex = 4
+        Me.lstApps.UseCompatibleStateImageBehavior = False
+        Me.lstApps.View = System.Windows.Forms.View.Details
+        '
+        'ColumnHeader1
+        '
+        Me.ColumnHeader1.Text = "Application Name"
+        Me.ColumnHeader1.Width = 305
+        '
+        'ColumnHeader2
+        '
+        Me.ColumnHeader2.Text = "Publisher"
+        Me.ColumnHeader2.Width = 244
+        '
+        'ColumnHeader3
+        '
+        Me.ColumnHeader3.Text = "Version"
+        Me.ColumnHeader3.Width = 120
+        '
+        'ColumnHeader5
+        '
+        Me.ColumnHeader5.Width = 0
+        '
+        'lblServiceType
+        '
+        Me.lblServiceType.AutoSize = True
+        Me.lblServiceType.Location = New System.Drawing.Point(12, 30)
+        Me.lblServiceType.Name = "lblServiceType"
+        Me.lblServiceType.Size = New System.Drawing.Size(73, 13)
+        Me.lblServiceType.TabIndex = 6
+        Me.lblServiceType.Text = "Service Type:"
+        '
+        'lblfileshareid
+        '
+        Me.lblfileshareid.AutoSize = True
+        Me.lblfileshareid.Location = New System.Drawing.Point(640, 12)
+        Me.lblfileshareid.Name = "lblfileshareid"
+        Me.lblfileshareid.Size = New System.Drawing.Size(0, 13)
+        Me.lblfileshareid.TabIndex = 7
+        Me.lblfileshareid.Visible = False
+        '
+        'lblos
+        '
+        Me.lblos.AutoSize = True
+        Me.lblos.Location = New System.Drawing.Point(12, 9)
+        Me.lblos.Name = "lblos"
+        Me.lblos.Size = New System.Drawing.Size(97, 13)
+        Me.lblos.TabIndex = 5
+        Me.lblos.Text = "Operating System:"
+        '
+        'lstusers
+        '
+        Me.lstusers.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader4, Me.ColumnHeader7, Me.ColumnHeader6})
+        Me.lstusers.GridLines = True
+        Me.lstusers.Location = New System.Drawing.Point(9, 180)
+        Me.lstusers.Name = "lstusers"
+        Me.lstusers.Size = New System.Drawing.Size(685, 124)
+        Me.lstusers.TabIndex = 8
+        Me.lstusers.UseCompatibleStateImageBehavior = False
+        Me.lstusers.View = System.Windows.Forms.View.Details
+        '
+        'ColumnHeader4
+        '
+        Me.ColumnHeader4.Text = "Assigned User"
+        Me.ColumnHeader4.Width = 185
+        '
+        'ColumnHeader7
+        '
+        Me.ColumnHeader7.Text = "Type"
+        Me.ColumnHeader7.Width = 62
+        '
+        'ColumnHeader6
+        '
+        Me.ColumnHeader6.Text = "Path"
+        Me.ColumnHeader6.Width = 423
+        '
+        'dlgassignments
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(706, 344)
+        Me.Controls.Add(Me.lstusers)
+        Me.Controls.Add(Me.lblfileshareid)
+        Me.Controls.Add(Me.lblServiceType)
+        Me.Controls.Add(Me.lblos)
+        Me.Controls.Add(Me.lstApps)
+        Me.Controls.Add(Me.OK_Button)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlgassignments"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Details for"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents lstApps As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblServiceType As System.Windows.Forms.Label
+    Friend WithEvents lblfileshareid As Label
+    Friend WithEvents lblos As System.Windows.Forms.Label
+    Friend WithEvents lstusers As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+End Class
