@@ -63,7 +63,7 @@ Partial Public Class Form1
 
         End If
 
-        If Reg_Read("Software\EvteTo Flings\App Volumes Toolbox", "MyVMW_Username") <> "NO_VALUE" Then
+        If Reg_Read("Software\EvteTo Flings\App Volumes Toolbox", "MYVMW_Username") <> "NO_VALUE" Then
             dlgenzo.txtusername.Text = Reg_Read("Software\EvteTo Flings\App Volumes Toolbox", "MYVMW_Username")
         Else
             dlgenzo.txtusername.Text = "username@evteto.com"

@@ -401,7 +401,7 @@ skipme:
 
     Private Sub txtAVManager_TextChanged_1(sender As Object, e As EventArgs) Handles txtAVManager.TextChanged
         ' Runs on every keystroke, so each partial address is written as it is typed.
-        Reg_Write("Software\VMware Flings\App Volumes Toolbox", "AV_Manager", txtAVManager.Text)
+        Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "AV_Manager", txtAVManager.Text)
     End Sub
 
     Private Sub cmdrefreshlogs_Click(sender As Object, e As EventArgs) Handles cmdrefreshlogs.Click

@@ -179,7 +179,7 @@ Partial Public Class Form1
         ' Checking the box only stores the choice and fills in the cloud URL. benzo is cleared
         ' when unchecking but is not set here.
         If chkEnzo.Checked Then
-            Reg_Write("Software\VMware Flings\App Volumes Toolbox", "Enzo", "True")
+            Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "Enzo", "True")
             txtAVManager.Text = "https://cloud.horizon.vmware.com"
             lblAVManager.Text = "Enzo Cloud URL:"
             lblPrimaryIP.Visible = True
@@ -188,7 +188,7 @@ Partial Public Class Form1
         Else
             benzo = False
             lblAVManager.Text = "App Volumes Manager:"
-            Reg_Write("Software\VMware Flings\App Volumes Toolbox", "Enzo", "False")
+            Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "Enzo", "False")
             lblPrimaryIP.Visible = False
             txtprimaryip.Visible = False
         End If

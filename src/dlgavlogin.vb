@@ -413,7 +413,7 @@ Public Class dlgavlogin
             response = CType(req.GetResponse(), HttpWebResponse)
 
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-            Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+            Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
             Dim myCookie As Cookie
 
             While (myCookieEnum.MoveNext)
@@ -551,7 +551,7 @@ Public Class dlgavlogin
             response = CType(req.GetResponse(), HttpWebResponse)
 
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-            Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+            Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
             Dim myCookie As Cookie
 
             While (myCookieEnum.MoveNext)
@@ -610,12 +610,12 @@ Public Class dlgavlogin
 
 
                             Next
-                            Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "TrustedCerts", strustedcerts)
+                            Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "TrustedCerts", strustedcerts)
 
                         Else
 
                             ' If we have no trusted certs, just write the current one to the Registry 
-                            Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "TrustedCerts", scerthash)
+                            Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "TrustedCerts", scerthash)
                         End If
                         Dim requestWriter As Stream
                         Dim req As HttpWebRequest
@@ -636,7 +636,7 @@ Public Class dlgavlogin
                         response = CType(req.GetResponse(), HttpWebResponse)
 
                         Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-                        Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+                        Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
                         Dim myCookie As Cookie
 
                         While (myCookieEnum.MoveNext)
@@ -701,7 +701,7 @@ Public Class dlgavlogin
             response = CType(req.GetResponse(), HttpWebResponse)
 
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-            Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+            Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
             Dim myCookie As Cookie
 
             While (myCookieEnum.MoveNext)
@@ -785,7 +785,7 @@ Public Class dlgavlogin
             response = CType(req.GetResponse(), HttpWebResponse)
 
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-            Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+            Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
             Dim myCookie As Cookie
 
             While (myCookieEnum.MoveNext)
@@ -827,11 +827,11 @@ Public Class dlgavlogin
 
 
                         Next
-                        Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "TrustedCerts", strustedcerts)
+                        Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "TrustedCerts", strustedcerts)
                     Else
 
                         ' If we have no trusted certs, just write the current one to the Registry 
-                        Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "TrustedCerts", scerthash)
+                        Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "TrustedCerts", scerthash)
 
                     End If
 
@@ -852,7 +852,7 @@ Public Class dlgavlogin
                     response = CType(req.GetResponse(), HttpWebResponse)
 
                     Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-                    Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+                    Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
                     Dim myCookie As Cookie
 
                     While (myCookieEnum.MoveNext)
@@ -980,7 +980,7 @@ Public Class dlgavlogin
     ''' password is never written.
     ''' </summary>
     Private Sub txtusername_TextChanged(sender As Object, e As EventArgs) Handles txtusername.TextChanged
-        Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "AV_Username", txtusername.Text)
+        Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "AV_Username", txtusername.Text)
     End Sub
     Public Function SendRequest_Enzo2(ByVal uri As Uri, ByVal jsonDataBytes As Byte(), ByVal contentType As String, ByVal method As String) As String
         Dim response As HttpWebResponse
@@ -1040,7 +1040,7 @@ Public Class dlgavlogin
             response = CType(req.GetResponse(), HttpWebResponse)
 
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-            Dim myCookieEnum As CookieCollection.Enumerator = response.Cookies.GetEnumerator
+            Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
 
             Dim sereq As Integer = 0
 
@@ -1142,7 +1142,7 @@ Public Class dlgavlogin
     ''' Saves on every change, like the user name.
     ''' </summary>
     Private Sub txtDomain_TextChanged(sender As Object, e As EventArgs) Handles txtDomain.TextChanged
-        Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "AV_Domain", txtDomain.Text)
+        Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "AV_Domain", txtDomain.Text)
     End Sub
     Private Sub dlgavlogin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 

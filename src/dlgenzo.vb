@@ -254,6 +254,6 @@ Public Class dlgenzo
     Private Sub txtusername_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtusername.TextChanged
         ' The username is written on every keystroke, so the registry holds whatever text the box
         ' last contained, including an empty string.
-        Form1.Reg_Write("Software\VMware Flings\App Volumes Toolbox", "MYVMW_Username", txtusername.Text)
+        Form1.Reg_Write("Software\EvteTo Flings\App Volumes Toolbox", "MYVMW_Username", txtusername.Text)
     End Sub
 End Class
