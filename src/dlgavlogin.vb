@@ -10,13 +10,20 @@ Public Class dlgavlogin
     ''' Hash of the last certificate seen by the validation callback. This is the value added to the
     ''' trusted list when the user accepts.
     ''' </summary>
-    Public scerthash As String
+    Public Shared scerthash As String
+    ''' <summary>
+    ''' The last certificate seen by the validation callback and its errors, shown by dlgCert, and
+    ''' the UI thread's Form1, which the callback reads from its worker thread.
+    ''' </summary>
+    Public Shared scert As X509Certificate2, scerterrors As SslPolicyErrors
+    Private Shared uiform As Form1
     ''' <summary>
     ''' The pieces of the last parsed manager version, kept by OK_Button_Click.
     ''' </summary>
     Public amajorversion As Array
     Public aversion As Array
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
+        uiform = Form1
 
         ' -----------------------------------------------------------------------------------------
         '                                   BENZO handling
@@ -471,52 +478,41 @@ Public Class dlgavlogin
     ''' Acceptance rests only on the stored hash list. sslPolicyErrors is shown to the user but
     ''' never decides the result, so a certificate with no errors is still rejected until its hash
     ''' has been accepted once.
+    ''' Under Mono this runs on a worker thread while the form's thread waits inside the request,
+    ''' so it keeps the certificate in Shared fields, reads the UI thread's Form1 and touches no
+    ''' form: fill_dlgcert fills dlgCert from the kept certificate on the form's thread.
     ''' </summary>
     Private Shared Function ServerCertificateValidationCallback(sender As Object, certificate As X509Certificate2, chain As X509Chain, sslPolicyErrors As SslPolicyErrors) As Boolean
 
-        ' Stored through the default form instance because a Shared method has no Me. SendRequest
-        ' and SendRequest_av3 read it back as scerthash after the handshake fails, so both must
-        ' refer to the same instance or the accepted hash is the wrong one.
-        dlgavlogin.scerthash = certificate.GetCertHashString()
-
-
-        ' With no stored hashes the dialog labels are filled before returning False, because
-        ' dlgCert is shown later from the TrustFailure handler and relies on these labels already
-        ' being set.
-        If Form1.atrustedcerts.Count = 0 Then
-            dlgCert.lblIssuedBy.Text = "Issued By: " + certificate.Issuer
-            dlgCert.lblIssuedto.Text = "Issued To: " + certificate.Subject
-            dlgCert.lblsn.Text = "Serial Number: " + certificate.GetSerialNumberString
-            dlgCert.lblvalidfrom.Text = "Valid from " + certificate.GetEffectiveDateString + " to " + certificate.GetExpirationDateString
-            dlgCert.lbl256fp.Text = "Thumbprint: " + certificate.Thumbprint
-            dlgCert.lblCertError.Text = "Certificate Errors: " + sslPolicyErrors.ToString
-
-            Return False
-
-        End If
+        ' SendRequest and SendRequest_av3 read the hash back as scerthash after the handshake fails.
+        scerthash = certificate.GetCertHashString()
+        scert = certificate
+        scerterrors = sslPolicyErrors
 
         ' A match returns True and lets the handshake go on. The retry made after the user accepts
         ' a certificate passes through here.
-        For Each thecerthash As Object In Form1.atrustedcerts
+        For Each thecerthash As Object In uiform.atrustedcerts
             If thecerthash = certificate.GetCertHashString() Then
-                Form1.imgbadcert.Visible = True
-                Form1.imginitalcert.Visible = False
+                uiform.BeginInvoke(New MethodInvoker(Sub()
+                                                         uiform.imgbadcert.Visible = True
+                                                         uiform.imginitalcert.Visible = False
+                                                     End Sub))
                 Return True
             End If
 
         Next
 
-
-        dlgCert.lblIssuedBy.Text = "Issued By: " + certificate.Issuer
-        dlgCert.lblIssuedto.Text = "Issued To: " + certificate.Subject
-        dlgCert.lblsn.Text = "Serial Number: " + certificate.GetSerialNumberString
-        dlgCert.lblvalidfrom.Text = "Valid from " + certificate.GetEffectiveDateString + " to " + certificate.GetExpirationDateString
-        dlgCert.lbl256fp.Text = "Thumbprint: " + certificate.Thumbprint
-        dlgCert.lblCertError.Text = "Certificate Errors: " + sslPolicyErrors.ToString
-
         Return False
 
     End Function
+    Private Sub fill_dlgcert()
+        dlgCert.lblIssuedBy.Text = "Issued By: " + scert.Issuer
+        dlgCert.lblIssuedto.Text = "Issued To: " + scert.Subject
+        dlgCert.lblsn.Text = "Serial Number: " + scert.GetSerialNumberString
+        dlgCert.lblvalidfrom.Text = "Valid from " + scert.GetEffectiveDateString + " to " + scert.GetExpirationDateString
+        dlgCert.lbl256fp.Text = "Thumbprint: " + scert.Thumbprint
+        dlgCert.lblCertError.Text = "Certificate Errors: " + scerterrors.ToString
+    End Sub
     ''' <summary>
     ''' Returns exactly "Success", "Failed" or "BadCert", and callers compare these strings. Every
     ''' error path shows its own message box, so callers do not report the failure again.
@@ -583,9 +579,10 @@ Public Class dlgavlogin
 
                 Form1.imginitalcert.Visible = False
                 Form1.imgbadcert.Visible = True
-                ' dlgCert was filled by the validation callback during the failed handshake. OK
+                ' dlgCert shows the certificate the callback kept during the failed handshake. OK
                 ' trusts scerthash. Any other result returns "BadCert", which connect_av turns
                 ' into bbadcert.
+                fill_dlgcert()
                 dlgCert.ShowDialog()
                 If dlgCert.DialogResult = Windows.Forms.DialogResult.OK Then
 
@@ -807,6 +804,7 @@ Public Class dlgavlogin
 
                 Form1.imginitalcert.Visible = False
                 Form1.imgbadcert.Visible = True
+                fill_dlgcert()
                 dlgCert.ShowDialog()
                 If dlgCert.DialogResult = Windows.Forms.DialogResult.OK Then
 
