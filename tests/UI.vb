@@ -1,0 +1,106 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports System.Threading
+Imports AppVolumes_Toolbox.My
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs each test on one thread, where the program's default form instances live, and answers
+''' the message boxes and dialogs that the program shows, in the order given.
+''' </summary>
+Public Module UI
+    Private ReadOnly work As New BlockingCollection(Of Action)
+    Private ReadOnly uithread As Thread = StartThread()
+
+    Private Function StartThread() As Thread
+        Dim t As New Thread(Sub()
+                                For Each a In work.GetConsumingEnumerable()
+                                    a()
+                                Next
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Runs body on the UI thread with fresh forms and waits for it.</summary>
+    Public Sub Run(body As Action)
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim
+            work.Add(Sub()
+                         Try
+                             MyProject.Forms.Form1 = Nothing
+                             MyProject.Forms.dlgavlogin = Nothing
+                             MyProject.Forms.dlgenzo = Nothing
+                             MyProject.Forms.dlgCert = Nothing
+                             MyProject.Forms.dlgapps = Nothing
+                             MyProject.Forms.dlgassignments = Nothing
+                             body()
+                         Catch ex As Exception
+                             failure = ex
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString())
+    End Sub
+
+    ''' <summary>Shows the program's main window as the start does.</summary>
+    Public Function MainForm(Optional restart As Boolean = False) As Form1
+        If restart Then MyProject.Forms.Form1 = Nothing
+        Dim f = MyProject.Forms.Form1
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Clicks c and answers each modal form that opens meanwhile with the next step;
+    ''' returns the texts of all the modal forms seen (a message box's message, else the title).</summary>
+    Public Function Click(c As Object, ParamArray steps() As Action(Of Form)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim todo As New Queue(Of Action(Of Form))(steps)
+        Dim handled As New HashSet(Of Form)
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                        If Not f.Visible Then handled.Remove(f) : Continue For
+                        If Not f.Modal OrElse handled.Contains(f) Then Continue For
+                        handled.Add(f)
+                        seen.Add(TextOf(f))
+                        Dim answer As Action(Of Form) = If(todo.Count > 0, todo.Dequeue(), Press(DialogResult.Cancel))
+                        f.BeginInvoke(New MethodInvoker(Sub() answer(f)))
+                    Next
+                End Sub
+            timer.Start()
+            CallByName(c, "PerformClick", CallType.Method)
+            Application.DoEvents()
+        End Using
+        Return seen
+    End Function
+
+    Public Function Press(result As DialogResult) As Action(Of Form)
+        Return Sub(f) f.DialogResult = result
+    End Function
+
+    ''' <summary>Types text into an input box and presses OK.</summary>
+    Public Function Type(text As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of TextBox)().First().Text = text
+                   f.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    Private Function TextOf(f As Form) As String
+        Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(field IsNot Nothing, CStr(field.GetValue(f)), f.Text)
+    End Function
+
+    Public Sub ClearSettings()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\EvteTo Flings", False)
+    End Sub
+End Module
