@@ -486,7 +486,7 @@ Public Class dlgavlogin
 
         ' SendRequest and SendRequest_av3 read the hash back as scerthash after the handshake fails.
         scerthash = certificate.GetCertHashString()
-        scert = certificate
+        scert = New X509Certificate2(certificate.GetRawCertData())
         scerterrors = sslPolicyErrors
 
         ' A match returns True and lets the handshake go on. The retry made after the user accepts

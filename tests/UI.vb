@@ -73,7 +73,14 @@ Public Module UI
                         handled.Add(f)
                         seen.Add(TextOf(f))
                         Dim answer As Action(Of Form) = If(todo.Count > 0, todo.Dequeue(), Press(DialogResult.Cancel))
-                        f.BeginInvoke(New MethodInvoker(Sub() answer(f)))
+                        f.BeginInvoke(New MethodInvoker(Sub()
+                                                         Try
+                                                             answer(f)
+                                                         Catch ex As Exception
+                                                             seen.Add(ex.ToString())
+                                                             f.DialogResult = DialogResult.Cancel
+                                                         End Try
+                                                     End Sub))
                     Next
                 End Sub
             timer.Start()
@@ -103,4 +110,21 @@ Public Module UI
     Public Sub ClearSettings()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\EvteTo Flings", False)
     End Sub
+End Module
+
+Public Module Stand_in
+    Public Function StubCertHash() As String
+        Return New System.Security.Cryptography.X509Certificates.X509Certificate2("/tmp/avtoolbox-stub/server.crt").GetCertHashString()
+    End Function
+
+    ''' <summary>Answers the sign-in dialog with the stand-in's user.</summary>
+    Public Function SignIn(Optional password As String = "Secret1") As Action(Of Form)
+        Return Sub(f)
+                   Dim d = DirectCast(f, dlgavlogin)
+                   d.txtDomain.Text = "EVTETO"
+                   d.txtusername.Text = "admin"
+                   d.txtpw.Text = password
+                   d.OK_Button.PerformClick()
+               End Sub
+    End Function
 End Module
