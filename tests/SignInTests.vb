@@ -30,3 +30,101 @@ Public Class SignInTests
                End Sub)
     End Sub
 End Class
+
+Public Class SignInRuleTests
+    <Fact>
+    Public Sub J2_RefusesAddressWithoutHttpOrWithPort()
+        UI.Run(Sub()
+                   Dim f = UI.MainForm()
+                   f.txtAVManager.Text = "localhost"
+                   Assert.Equal({"Please provide the full path to the AV Manager - https://avmanager.company.com"}, UI.Click(f.cmdlogin, UI.Press(DialogResult.OK)))
+                   f.txtAVManager.Text = "https://localhost:3443"
+                   Assert.Equal({"Please enter the AV Manager Address without ports - https://avmanager.company.com"}, UI.Click(f.cmdlogin, UI.Press(DialogResult.OK)))
+                   Assert.False(f.tabAV.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J2_WrongPasswordShowsTheErrorAndTheDialogStays()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   f = UI.MainForm(restart:=True)
+                   Dim stays As Boolean
+                   Dim seen = UI.Click(f.cmdlogin, Sub(d)
+                                                       Stand_in.SignIn("wrong")(d)
+                                                       stays = d.Visible
+                                                       d.DialogResult = DialogResult.Cancel
+                                                   End Sub)
+                   Assert.True(stays)
+                   Assert.StartsWith("Error Logging into App Volumes Manager: ", seen(1))
+                   Assert.False(f.tabAV.Enabled)
+                   Assert.Equal("Connect to App Volumes API", f.cmdlogin.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J4_CancelledCertificateShowsInvalidCertificateAndTheDialogStays()
+        UI.Run(Sub()
+                   UI.ClearSettings()
+                   Dim f = UI.MainForm()
+                   f.txtAVManager.Text = "https://localhost"
+                   Dim stays As Boolean
+                   Dim seen = UI.Click(f.cmdlogin, Sub(d)
+                                                       Stand_in.SignIn()(d)
+                                                       stays = d.Visible
+                                                       d.DialogResult = DialogResult.Cancel
+                                                   End Sub, UI.Press(DialogResult.Cancel), UI.Press(DialogResult.OK))
+                   Assert.True(stays)
+                   Assert.Equal("Certificate", seen(1))
+                   Assert.StartsWith("Cannot connect to server https://localhost" & vbCrLf & "becuase of an invalid Certificate", seen(2))
+                   Assert.False(f.tabAV.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J3_Version2FallsBackToThePlainAddressAndDisablesVersion3Tabs()
+        UI.Run(Sub()
+                   Stand_in.Restart("2.12.0-5678")
+                   Try
+                       Dim f = Stand_in.Connected()
+                       Assert.Equal("2", f.smajorversion)
+                       Assert.True(f.bav210)
+                       Assert.Equal("Disconnect from App Volumes API", f.cmdlogin.Text)
+                       Assert.False(f.tabAV.TabPages(2).Enabled)
+                       Assert.False(f.tabAV.TabPages(5).Enabled)
+                       Assert.False(f.tabAV.TabPages(6).Enabled)
+                       Assert.True(f.tabAV.TabPages(3).Enabled)
+                   Finally
+                       Stand_in.Restart()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J5_DisconnectClearsTheSessionAndTheLists()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)
+                   Assert.NotEqual(0, f.lstWritables.Items.Count)
+                   Dim seen = UI.Click(f.cmdlogin, UI.Press(DialogResult.Yes))
+                   Assert.Equal({"Are you sure you want to disconnect from https://localhost?"}, seen)
+                   Assert.Equal("Connect to App Volumes API", f.cmdlogin.Text)
+                   Assert.Equal(0, f.lstWritables.Items.Count)
+                   Assert.Equal("", f.ssession)
+                   Assert.False(f.tabAV.Enabled)
+                   Assert.True(f.imgdisconnected.Visible)
+                   Assert.False(f.imgconnected.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J15_ExpiredSessionAsksToLoginAgain()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   Stand_in.Restart()
+                   Dim seen = UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4, UI.Press(DialogResult.OK), UI.Press(DialogResult.OK))
+                   Assert.NotEmpty(seen)
+                   Assert.All(seen, Sub(m) Assert.Equal("Session expired. Please login again.", m))
+               End Sub)
+    End Sub
+End Class

@@ -31,6 +31,10 @@ Public Module UI
         Using done As New ManualResetEventSlim
             work.Add(Sub()
                          Try
+                             ' A new start opens new connections, whose certificates are checked again.
+                             For Each u In {"https://localhost", "https://localhost:3443", "https://127.0.0.1:3443"}
+                                 Net.ServicePointManager.FindServicePoint(New Uri(u)).CloseConnectionGroup(Nothing)
+                             Next
                              MyProject.Forms.Form1 = Nothing
                              MyProject.Forms.dlgavlogin = Nothing
                              MyProject.Forms.dlgenzo = Nothing
@@ -61,6 +65,11 @@ Public Module UI
     ''' <summary>Clicks c and answers each modal form that opens meanwhile with the next step;
     ''' returns the texts of all the modal forms seen (a message box's message, else the title).</summary>
     Public Function Click(c As Object, ParamArray steps() As Action(Of Form)) As List(Of String)
+        Return Answer(Sub() CallByName(c, "PerformClick", CallType.Method), steps)
+    End Function
+
+    ''' <summary>Does act (a click, a tab change) and answers the modal forms as Click does.</summary>
+    Public Function Answer(act As Action, ParamArray steps() As Action(Of Form)) As List(Of String)
         Dim seen As New List(Of String)
         Dim todo As New Queue(Of Action(Of Form))(steps)
         Dim handled As New HashSet(Of Form)
@@ -72,10 +81,10 @@ Public Module UI
                         If Not f.Modal OrElse handled.Contains(f) Then Continue For
                         handled.Add(f)
                         seen.Add(TextOf(f))
-                        Dim answer As Action(Of Form) = If(todo.Count > 0, todo.Dequeue(), Press(DialogResult.Cancel))
+                        Dim reply As Action(Of Form) = If(todo.Count > 0, todo.Dequeue(), Press(DialogResult.Cancel))
                         f.BeginInvoke(New MethodInvoker(Sub()
                                                          Try
-                                                             answer(f)
+                                                             reply(f)
                                                          Catch ex As Exception
                                                              seen.Add(ex.ToString())
                                                              f.DialogResult = DialogResult.Cancel
@@ -84,7 +93,7 @@ Public Module UI
                     Next
                 End Sub
             timer.Start()
-            CallByName(c, "PerformClick", CallType.Method)
+            act()
             Application.DoEvents()
         End Using
         Return seen
@@ -126,5 +135,29 @@ Public Module Stand_in
                    d.txtpw.Text = password
                    d.OK_Button.PerformClick()
                End Sub
+    End Function
+
+    ''' <summary>Restarts the stand-in with its data as in the file (and the given version).</summary>
+    Public Sub Restart(Optional version As String = "")
+        Dim dir = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/start.sh"))
+            dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
+        Loop
+        Using p = Process.Start(New ProcessStartInfo("bash", "stubs/start.sh " & version) With {.WorkingDirectory = dir, .UseShellExecute = False})
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
+    ''' <summary>Starts the main window with the stand-in's certificate trusted by an earlier run
+    ''' and signs in to https://localhost.</summary>
+    Public Function Connected() As Form1
+        UI.ClearSettings()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\EvteTo Flings\App Volumes Toolbox").SetValue("TrustedCerts", StubCertHash())
+        Dim f = UI.MainForm()
+        f.txtAVManager.Text = "https://localhost"
+        Assert.Equal({"Login to App Volumes Manager"}, UI.Click(f.cmdlogin, SignIn()))
+        Assert.True(f.tabAV.Enabled)
+        Return f
     End Function
 End Module
