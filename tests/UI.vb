@@ -106,15 +106,39 @@ Public Module UI
     ''' <summary>Types text into an input box and presses OK.</summary>
     Public Function Type(text As String) As Action(Of Form)
         Return Sub(f)
-                   f.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of TextBox)().First().Text = text
+                   AllControls(f).OfType(Of TextBox)().First().Text = text
                    f.DialogResult = DialogResult.OK
                End Sub
+    End Function
+
+    ''' <summary>Types a file name into a save dialog and presses Save.</summary>
+    Public Function SaveAs(file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim all = AllControls(f)
+                   all.OfType(Of ComboBox)().First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+               End Sub
+    End Function
+
+    Private Function AllControls(c As Control) As List(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) AllControls(x).Concat({x})).ToList()
     End Function
 
     Private Function TextOf(f As Form) As String
         Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return If(field IsNot Nothing, CStr(field.GetValue(f)), f.Text)
     End Function
+
+    ''' <summary>The rows of a list, each as its cells joined by "|".</summary>
+    Public Function Rows(lv As ListView) As List(Of String)
+        Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))).ToList()
+    End Function
+
+    Public Sub Check(lv As ListView, ParamArray names() As String)
+        For Each i As ListViewItem In lv.Items
+            i.Checked = names.Contains(i.Text)
+        Next
+    End Sub
 
     Public Sub ClearSettings()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\EvteTo Flings", False)

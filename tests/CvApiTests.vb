@@ -1,0 +1,79 @@
+Public Class CvApiTests
+    <Fact>
+    Public Sub J6_OnlineEntitiesListTheStandInsEntities()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   UI.Click(f.cmdGetOnline)
+                   Dim rows = UI.Rows(f.lstOnline).Select(Function(r) r.Substring(r.IndexOf("|"c) + 1)).ToList()
+                   Assert.Equal({"User|EVTETO\jdoe|Good|1 hours 35 minutes", "Computer|EVTETO\PC01$|Good|1 days 1 hours"}, rows)
+                   Assert.False(f.lblnoonline.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J10_AttachmentsListTheStandInsAttachments()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage5)
+                   Dim rows = UI.Rows(f.lstAttachments)
+                   Assert.Equal(2, rows.Count)
+                   Assert.StartsWith("AppStack|User|Office|EVTETO\PC01$|", rows(0))
+                   Assert.EndsWith("|1 hours 35 minutes", rows(0))
+                   Assert.StartsWith("Writable|User|jdoe!20!wv|EVTETO\PC01$|", rows(1))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J7_ServerLogShownTailedSearchedAutoRefreshedAndDownloaded()
+        UI.Run(Sub()
+                   Dim f = Stand_in.Connected()
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage1)
+                   UI.Click(f.cmdrefreshlogs)
+                   Assert.Contains("POST /cv_api/sessions 200", f.rtblog.Text)
+                   Assert.Equal(f.rtblog.TextLength, f.rtblog.SelectionStart)
+                   For i = 1 To 25
+                       UI.Click(f.cmdrefreshlogs)
+                   Next
+                   f.chktail.Checked = True
+                   UI.Click(f.cmdrefreshlogs)
+                   Assert.Equal(20, f.rtblog.Text.TrimEnd().Split(vbLf).Length)
+                   Assert.EndsWith("GET /activity/server_tail 200", f.rtblog.Text.TrimEnd())
+
+                   UI.Answer(Sub() f.SearchToolStripMenuItem.PerformClick(), UI.Type("server_tail"))
+                   Dim at = f.rtblog.Text.IndexOf("server_tail")
+                   f.rtblog.Select(at, 11)
+                   Assert.Equal(Drawing.Color.Yellow, f.rtblog.SelectionColor)
+                   f.rtblog.Select(f.rtblog.Text.LastIndexOf("server_tail"), 11)
+                   Assert.Equal(Drawing.Color.Yellow, f.rtblog.SelectionColor)
+
+                   f.txtrefresh.Text = "1"
+                   f.chkrefresh.Checked = True
+                   Assert.Equal(1000, f.Timer1.Interval)
+                   Dim before = f.rtblog.Text
+                   Dim until = DateTime.Now.AddSeconds(3)
+                   Do While f.rtblog.Text = before AndAlso DateTime.Now < until
+                       Application.DoEvents()
+                       Threading.Thread.Sleep(50)
+                   Loop
+                   f.chkrefresh.Checked = False
+                   Assert.NotEqual(before, f.rtblog.Text)
+
+                   Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".log")
+                   Dim seen = UI.Click(f.cmdExport, UI.SaveAs(file), UI.Press(DialogResult.OK))
+                   Assert.Equal("App Volumes Log Exported to: " & file, seen(1))
+                   Assert.Contains("GET /activity/server_tail 200", IO.File.ReadAllText(file))
+                   Assert.True(IO.File.ReadAllText(file).Split(vbLf).Length > 25)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J14_AboutShowsTheVersionAndExitAsks()
+        UI.Run(Sub()
+                   Dim f = UI.MainForm()
+                   Dim seen = UI.Answer(Sub() f.AboutToolStripMenuItem.PerformClick(), UI.Press(DialogResult.OK))
+                   Assert.StartsWith("App Volumes Toolbox" & vbCrLf & "Version: " & f.ProductVersion, seen.Single())
+                   seen = UI.Answer(Sub() f.ExitToolStripMenuItem.PerformClick(), UI.Press(DialogResult.No))
+                   Assert.Equal({"Are you sure you want to exit?"}, seen)
+               End Sub)
+    End Sub
+End Class
