@@ -18,8 +18,6 @@ Public Class dlgenzo
             dlgavlogin.Text = "Login to Enzo Instance"
             dlgavlogin.ShowDialog()
         End If
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(sender As System.Object, e As System.EventArgs) Handles Cancel_Button.Click
