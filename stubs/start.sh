@@ -3,7 +3,7 @@
 # the toolbox on this machine; it is not the real product. Makes and trusts its CA and certificate,
 # points the cloud host name that src/ fixes at 127.0.0.1, and (re)starts the server in the
 # background on 443 (and 3443 for a version 3). Running it again restarts it with fresh state.
-# Usage: bash stubs/start.sh [version]   (default: the version in data.json)
+# Usage: [STUB_DATA=file] bash stubs/start.sh [version]   (default: data.json and its version)
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 state=/tmp/avtoolbox-stub
@@ -28,7 +28,7 @@ if [ ! -f "$state/bin/avstub.dll" ] || [ -n "$(find "$here" -newer "$state/bin/a
   dotnet build -nologo -v q -c Release -o "$state/bin" "$here/Stub.vbproj" >"$state/build.log" || { cat "$state/build.log"; exit 1; }
 fi
 if [ -f "$state/pid" ]; then kill "$(cat "$state/pid")" 2>/dev/null || true; sleep 0.5; fi
-STUB_VERSION=${1:-} nohup dotnet "$state/bin/avstub.dll" "$here/data.json" "$state/server.crt" "$state/server.key" >"$state/server.log" 2>&1 &
+STUB_VERSION=${1:-} nohup dotnet "$state/bin/avstub.dll" "${STUB_DATA:-$here/data.json}" "$state/server.crt" "$state/server.key" >"$state/server.log" 2>&1 &
 echo $! > "$state/pid"
 for _ in $(seq 100); do
   curl -s -o /dev/null https://localhost/log && { cat "$state/server.log"; exit 0; }

@@ -77,3 +77,38 @@ Public Class CvApiTests
                End Sub)
     End Sub
 End Class
+
+Public Class EmptyInventoryTests
+    <Fact>
+    Public Sub NoneMessagesForAnEmptyInventory()
+        UI.Run(Sub()
+                   Dim js As New Web.Script.Serialization.JavaScriptSerializer
+                   Dim data = js.Deserialize(Of Dictionary(Of String, Object))(IO.File.ReadAllText(IO.Path.Combine(Stand_in.Root(), "stubs/data.json")))
+                   For Each key In {"online", "attachments", "services", "stacks", "applications", "writables"}
+                       data(key) = New Object() {}
+                   Next
+                   Dim file = IO.Path.GetTempFileName()
+                   IO.File.WriteAllText(file, js.Serialize(data))
+                   Stand_in.Restart(data:=file)
+                   Try
+                       Dim f = Stand_in.Connected()
+                       UI.Click(f.cmdGetOnline)
+                       Assert.True(f.lblnoonline.Visible)
+                       For Each page In {f.TabPage4, f.TabPage5, f.tabavtoolbox, f.Assignments, f.TabPage6}
+                           UI.Answer(Sub() f.tabAV.SelectedTab = page)
+                       Next
+                       Assert.True(f.lblnoapps.Visible)
+                       f.tabAV.SelectedTab = f.TabPage5
+                       Assert.True(f.lblnoattachments.Visible)
+                       f.tabAV.SelectedTab = f.tabavtoolbox
+                       Assert.True(f.lblnoas.Visible)
+                       f.tabAV.SelectedTab = f.Assignments
+                       Assert.True(f.lblnoassignments.Visible)
+                       f.tabAV.SelectedTab = f.TabPage4
+                       Assert.True(f.lblnowv.Visible)
+                   Finally
+                       Stand_in.Restart()
+                   End Try
+               End Sub)
+    End Sub
+End Class

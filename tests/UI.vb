@@ -161,13 +161,20 @@ Public Module Stand_in
                End Sub
     End Function
 
-    ''' <summary>Restarts the stand-in with its data as in the file (and the given version).</summary>
-    Public Sub Restart(Optional version As String = "")
+    ''' <summary>The project's folder.</summary>
+    Public Function Root() As String
         Dim dir = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.File.Exists(IO.Path.Combine(dir, "stubs/start.sh"))
             dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
-        Using p = Process.Start(New ProcessStartInfo("bash", "stubs/start.sh " & version) With {.WorkingDirectory = dir, .UseShellExecute = False})
+        Return dir
+    End Function
+
+    ''' <summary>Restarts the stand-in with its data as in the file (and the given version).</summary>
+    Public Sub Restart(Optional version As String = "", Optional data As String = "")
+        Dim start As New ProcessStartInfo("bash", "stubs/start.sh " & version) With {.WorkingDirectory = Root(), .UseShellExecute = False}
+        start.EnvironmentVariables("STUB_DATA") = data
+        Using p = Process.Start(start)
             p.WaitForExit()
             Assert.Equal(0, p.ExitCode)
         End Using
