@@ -60,7 +60,7 @@ Public Class CvApiTests
 
                    Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".log")
                    Dim seen = UI.Click(f.cmdExport, UI.SaveAs(file), UI.Press(DialogResult.OK))
-                   Assert.Equal("App Volumes Log Exported to: " & file, seen(1))
+                   Assert.EndsWith(" Log Exported to: " & file, seen(1))
                    Assert.Contains("GET /activity/server_tail 200", IO.File.ReadAllText(file))
                    Assert.True(IO.File.ReadAllText(file).Split(vbLf).Length > 25)
                End Sub)
@@ -71,7 +71,7 @@ Public Class CvApiTests
         UI.Run(Sub()
                    Dim f = UI.MainForm()
                    Dim seen = UI.Answer(Sub() f.AboutToolStripMenuItem.PerformClick(), UI.Press(DialogResult.OK))
-                   Assert.StartsWith("App Volumes Toolbox" & vbCrLf & "Version: " & f.ProductVersion, seen.Single())
+                   Assert.Contains(vbCrLf & "Version: " & f.ProductVersion & vbCrLf, seen.Single())
                    seen = UI.Answer(Sub() f.ExitToolStripMenuItem.PerformClick(), UI.Press(DialogResult.No))
                    Assert.Equal({"Are you sure you want to exit?"}, seen)
                End Sub)

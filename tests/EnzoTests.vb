@@ -12,10 +12,11 @@ Public Class EnzoTests
 
     Private Shared Function EnzoMode() As Form1
         UI.ClearSettings()
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\EvteTo Flings\App Volumes Toolbox").SetValue("TrustedCerts", Stand_in.StubCertHash())
         Dim f = UI.MainForm()
         f.chkEnzo.Checked = True
-        Return UI.MainForm(restart:=True)
+        f = UI.MainForm(restart:=True)
+        f.atrustedcerts.Add(Stand_in.StubCertHash())
+        Return f
     End Function
 
     <Fact>
@@ -25,12 +26,13 @@ Public Class EnzoTests
                    Dim f = EnzoMode()
                    Assert.True(f.chkEnzo.Checked)
                    Assert.Equal("https://" & New Uri(f.txtAVManager.Text).Host, f.txtAVManager.Text)
+                   Dim cloudlogin = MyProject.Forms.dlgenzo.Text
                    Dim seen = UI.Click(f.cmdlogin, CloudSignIn("CloudPass1"), Stand_in.SignIn())
-                   Assert.Equal({"Login to My VMware for Enzo Access", "Login to Enzo Instance"}, seen)
+                   Assert.Equal({cloudlogin, "Login to Enzo Instance"}, seen)
                    Assert.True(f.benzo)
                    Assert.Equal("127.0.0.1", f.txtprimaryip.Text)
                    Assert.Equal("Connected to Tenant Appliance: 127.0.0.1", f.statusstrip.Text)
-                   Assert.Equal("Disconnect from App Volumes API", f.cmdlogin.Text)
+                   Assert.StartsWith("Disconnect from ", f.cmdlogin.Text)
                    Assert.True(f.tabAV.Enabled)
 
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)

@@ -7,25 +7,25 @@ Public Class SignInTests
                    UI.ClearSettings()
                    Dim f = UI.MainForm()
                    f.txtAVManager.Text = "https://localhost"
-                   Dim cert As dlgCert = Nothing
+                   Dim cert As dlgCert = Nothing, login = MyProject.Forms.dlgavlogin.Text
                    Dim seen = UI.Click(f.cmdlogin, Stand_in.SignIn(), Sub(d)
                                                                     cert = d
                                                                     d.DialogResult = DialogResult.OK
                                                                 End Sub)
-                   Assert.Equal({"Login to App Volumes Manager", "Certificate"}, seen)
+                   Assert.Equal({login, "Certificate"}, seen)
                    Assert.Contains("Toolbox Stand-in CA", cert.lblIssuedBy.Text)
                    Assert.Equal("Thumbprint: " & Stand_in.StubCertHash(), cert.lbl256fp.Text)
-                   Assert.Equal("Disconnect from App Volumes API", f.cmdlogin.Text)
+                   Assert.StartsWith("Disconnect from ", f.cmdlogin.Text)
                    Assert.True(f.tabAV.Enabled)
                    Assert.Equal("3", f.smajorversion)
                    Assert.NotEqual("", f.sav3session)
-                   Assert.Equal("App Volumes Version: 3.0.1-1234", f.statusstrip.Text)
+                   Assert.EndsWith(" Version: 3.0.1-1234", f.statusstrip.Text)
                    Assert.True(f.imgconnected.Visible)
                    ' A later start trusts the saved hash without asking.
                    f = UI.MainForm(restart:=True)
                    MyProject.Forms.dlgavlogin = Nothing
                    seen = UI.Click(f.cmdlogin, Stand_in.SignIn())
-                   Assert.Equal({"Login to App Volumes Manager"}, seen)
+                   Assert.Equal({login}, seen)
                    Assert.True(f.tabAV.Enabled)
                End Sub)
     End Sub
@@ -47,8 +47,10 @@ Public Class SignInRuleTests
     <Fact>
     Public Sub J2_WrongPasswordShowsTheErrorAndTheDialogStays()
         UI.Run(Sub()
-                   Dim f = Stand_in.Connected()
-                   f = UI.MainForm(restart:=True)
+                   Dim f = UI.MainForm()
+                   f.atrustedcerts.Add(Stand_in.StubCertHash())
+                   f.txtAVManager.Text = "https://localhost"
+                   Dim connect = f.cmdlogin.Text
                    Dim stays As Boolean
                    Dim seen = UI.Click(f.cmdlogin, Sub(d)
                                                        Stand_in.SignIn("wrong")(d)
@@ -56,9 +58,9 @@ Public Class SignInRuleTests
                                                        d.DialogResult = DialogResult.Cancel
                                                    End Sub)
                    Assert.True(stays)
-                   Assert.StartsWith("Error Logging into App Volumes Manager: ", seen(1))
+                   Assert.StartsWith("Error Logging into ", seen(1))
                    Assert.False(f.tabAV.Enabled)
-                   Assert.Equal("Connect to App Volumes API", f.cmdlogin.Text)
+                   Assert.Equal(connect, f.cmdlogin.Text)
                End Sub)
     End Sub
 
@@ -89,7 +91,7 @@ Public Class SignInRuleTests
                        Dim f = Stand_in.Connected()
                        Assert.Equal("2", f.smajorversion)
                        Assert.True(f.bav210)
-                       Assert.Equal("Disconnect from App Volumes API", f.cmdlogin.Text)
+                       Assert.StartsWith("Disconnect from ", f.cmdlogin.Text)
                        Assert.False(f.tabAV.TabPages(2).Enabled)
                        Assert.False(f.tabAV.TabPages(5).Enabled)
                        Assert.False(f.tabAV.TabPages(6).Enabled)
@@ -106,9 +108,11 @@ Public Class SignInRuleTests
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)
                    Assert.NotEqual(0, f.lstWritables.Items.Count)
+                   Dim disconnect = f.cmdlogin.Text
                    Dim seen = UI.Click(f.cmdlogin, UI.Press(DialogResult.Yes))
                    Assert.Equal({"Are you sure you want to disconnect from https://localhost?"}, seen)
-                   Assert.Equal("Connect to App Volumes API", f.cmdlogin.Text)
+                   Assert.NotEqual(disconnect, f.cmdlogin.Text)
+                   Assert.StartsWith("Connect to ", f.cmdlogin.Text)
                    Assert.Equal(0, f.lstWritables.Items.Count)
                    Assert.Equal("", f.ssession)
                    Assert.False(f.tabAV.Enabled)

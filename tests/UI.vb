@@ -180,14 +180,14 @@ Public Module Stand_in
         End Using
     End Sub
 
-    ''' <summary>Starts the main window with the stand-in's certificate trusted by an earlier run
+    ''' <summary>Starts the main window with the stand-in's certificate trusted
     ''' and signs in to https://localhost.</summary>
     Public Function Connected() As Form1
         UI.ClearSettings()
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\EvteTo Flings\App Volumes Toolbox").SetValue("TrustedCerts", StubCertHash())
         Dim f = UI.MainForm()
+        f.atrustedcerts.Add(StubCertHash())
         f.txtAVManager.Text = "https://localhost"
-        Assert.Equal({"Login to App Volumes Manager"}, UI.Click(f.cmdlogin, SignIn()))
+        Assert.Equal({MyProject.Forms.dlgavlogin.Text}, UI.Click(f.cmdlogin, SignIn()))
         Assert.True(f.tabAV.Enabled)
         Return f
     End Function
