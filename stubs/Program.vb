@@ -123,12 +123,12 @@ Module Program
                 Return (200, "{""status"":""ok"",""took"":1,""data"":" & Ser(New With {.id = I(st, "id"), .name = S(st, "name")}) &
                         ",""identity"":" & Ser(S(st, "name")) & ",""enabled"":false}")
             End If
-            Return (200, Single_(PackageDetail(st)))
+            Return (200, Listing(PackageDetail(st)))
         End If
         If method = "GET" AndAlso parts.Length = 5 AndAlso p.StartsWith("/xmp/workspace/services/") Then
             Dim sv = Find("services", parts(4))
             If sv Is Nothing Then Return (404, Obj("error", "Not found"))
-            Return (200, Single_(ServiceDetail(sv)))
+            Return (200, Listing(ServiceDetail(sv)))
         End If
         If method = "POST" AndAlso parts.Length = 6 AndAlso p.StartsWith("/xmp/file_share/file_shares/") AndAlso parts(5) = "import" Then
             If parts(4) <> S(data("file_share"), "id") Then Return (404, Obj("error", "Not found"))
@@ -355,11 +355,8 @@ Module Program
         Return "{" & Ser(key) & ":" & Ser(value) & "}"
     End Function
 
-    Private Function Listing(rows As IEnumerable(Of Object)) As String
-        Return "{""data"":" & Ser(rows) & ",""took"":1}"
-    End Function
-
-    Private Function Single_(row As Object) As String
-        Return "{""data"":" & Ser(row) & ",""took"":1}"
+    ' The xmp reply: a list or one object under "data", followed by "took".
+    Private Function Listing(content As Object) As String
+        Return "{""data"":" & Ser(content) & ",""took"":1}"
     End Function
 End Module
