@@ -87,6 +87,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TabPage3_Enter(sender As Object, e As EventArgs) Handles TabPage3.Enter
+        ' Mono raises a page's Enter again each time focus moves between the page's own
+        ' controls; this page and the others skip it, and load when they are opened.
+        If TabPage3.Contains(ActiveControl) Then Exit Sub
         ' Without a tenant none of the cv_api tabs are queried.
         If bnotenant Then
             Exit Sub
@@ -112,6 +115,7 @@ Partial Public Class Form1
 
 
     Private Sub TabPage4_Enter(sender As Object, e As EventArgs) Handles TabPage4.Enter
+        If TabPage4.Contains(ActiveControl) Then Exit Sub
         If bnotenant Then
             Exit Sub
         End If
@@ -195,6 +199,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub tabavtoolbox_Enter(sender As Object, e As EventArgs) Handles tabavtoolbox.Enter
+        If tabavtoolbox.Contains(ActiveControl) Then Exit Sub
         ' Version 2 managers have no /xmp/workspace endpoints, so the tab is left untouched.
         If smajorversion = "2" Then
             Exit Sub
@@ -207,6 +212,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TabPage5_Enter(sender As Object, e As EventArgs) Handles TabPage5.Enter
+        If TabPage5.Contains(ActiveControl) Then Exit Sub
         If bnotenant Then
             Exit Sub
         End If
@@ -227,6 +233,7 @@ Partial Public Class Form1
 
 
     Private Sub Assignments_Enter(sender As Object, e As EventArgs) Handles Assignments.Enter
+        If Assignments.Contains(ActiveControl) Then Exit Sub
         ' Both lists are cleared before the version check, so a version 2 manager always shows an
         ' empty assignments tab.
         alistassignments.Clear()
@@ -255,6 +262,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TabPage6_Enter(sender As Object, e As EventArgs) Handles TabPage6.Enter
+        If TabPage6.Contains(ActiveControl) Then Exit Sub
 
         If smajorversion = "2" Then
             Exit Sub

@@ -62,10 +62,14 @@ Public Module UI
         Return f
     End Function
 
-    ''' <summary>Clicks c and answers each modal form that opens meanwhile with the next step;
-    ''' returns the texts of all the modal forms seen (a message box's message, else the title).</summary>
+    ''' <summary>Clicks c, focusing it first as the mouse does, and answers each modal form that opens
+    ''' meanwhile with the next step; returns the texts of all the modal forms seen (a message box's
+    ''' message, else the title).</summary>
     Public Function Click(c As Object, ParamArray steps() As Action(Of Form)) As List(Of String)
-        Return Answer(Sub() CallByName(c, "PerformClick", CallType.Method), steps)
+        Return Answer(Sub()
+                          If TypeOf c Is Control Then DirectCast(c, Control).Focus()
+                          CallByName(c, "PerformClick", CallType.Method)
+                      End Sub, steps)
     End Function
 
     ''' <summary>Does act (a click, a tab change) and answers the modal forms as Click does.</summary>
@@ -134,7 +138,9 @@ Public Module UI
         Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))).ToList()
     End Function
 
+    ''' <summary>Ticks the named rows of a list and no others, focusing it first as the mouse does.</summary>
     Public Sub Check(lv As ListView, ParamArray names() As String)
+        lv.Focus()
         For Each i As ListViewItem In lv.Items
             i.Checked = names.Contains(i.Text)
         Next
