@@ -120,6 +120,7 @@ Module Program
             If st Is Nothing Then Return (404, Obj("error", "Not found"))
             If method = "DELETE" Then
                 data("stacks").AsArray().Remove(st)
+                For Each a In AppsOf(st) : data("applications").AsArray().Remove(a) : Next
                 Return (200, "{""status"":""ok"",""took"":1,""data"":" & Ser(New With {.id = I(st, "id"), .name = S(st, "name")}) &
                         ",""identity"":" & Ser(S(st, "name")) & ",""enabled"":false}")
             End If
