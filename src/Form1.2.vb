@@ -92,8 +92,11 @@ Partial Public Class Form1
         Dim _IsConnected As Boolean = _TcpClientAsyncResult.AsyncWaitHandle.WaitOne(Timeout, False)
         If _TcpClientAsyncResult.IsCompleted Then
             If _IsConnected = True Then
-                _NetBIOS.EndConnect(_TcpClientAsyncResult)
-                _Result = True
+                Try
+                    _NetBIOS.EndConnect(_TcpClientAsyncResult)
+                    _Result = True
+                Catch ex As System.Net.Sockets.SocketException
+                End Try
             End If
         End If
         _NetBIOS.Close()
@@ -105,6 +108,7 @@ Partial Public Class Form1
         Try
             Dim skey = My.Computer.Registry.CurrentUser.OpenSubKey(spath, True)
             Dim sValue As String = skey.GetValue(sname)
+            skey.Close()
 
             If sValue = Nothing Then
                 Return "NO_VALUE"
@@ -123,6 +127,7 @@ Partial Public Class Form1
         If skey Is Nothing Then
             Return False
         Else
+            skey.Close()
             Return True
         End If
     End Function
@@ -149,8 +154,11 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Like the sign-in dialogs, accepts only a certificate whose hash is in atrustedcerts.
+    ''' </summary>
     Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
-        Return True
+        Return atrustedcerts.Contains(certification.GetCertHashString())
     End Function
 
     Public Sub get_log()

@@ -379,8 +379,8 @@ Partial Public Class Form1
 
                     Next
                 Case "file_share_sync"
-                    ' Any response containing "ok" anywhere is reported as success.
-                    If InStr(responseData, "ok") > 0 Then
+                    ' Only a response holding "ok" in its quotes is reported as success.
+                    If InStr(responseData, Chr(34) & "ok" & Chr(34)) > 0 Then
                         MsgBox("File Share Sync Initiated Successfully", vbInformation, "Sync File Share")
                     Else
                         MsgBox("Error Syncing File Share: " & responseData, vbOKOnly + vbExclamation, "Error Syncing File Share")

@@ -59,7 +59,7 @@ Partial Public Class Form1
                 endOfText = True
             Else
                 T.[Select](n, Word.Length)
-                T.SelectionColor = Color.Yellow
+                T.SelectionColor = color1
                 T.SelectionBackColor = Color.Black
                 ' Resuming at n + 1 instead of n + Word.Length also finds overlapping matches.
                 ' Searching "aa" in "aaa" marks positions 0 and 1.
@@ -377,8 +377,10 @@ skipme:
         Next
 
         ' Reached after a non-benzo delete, a declined prompt or an empty selection. The reload
-        ' always uses txtAVManager, never txtprimaryip.
-        If smajorversion = "3" Then
+        ' uses txtprimaryip in benzo mode, like the delete.
+        If benzo = True Then
+            uri = New System.Uri("https://" + txtprimaryip.Text + ":3443" + "/cv_api/writables")
+        ElseIf smajorversion = "3" Then
             uri = New System.Uri(txtAVManager.Text + ":3443" + "/cv_api/writables")
         Else 'non 3 releases don't use the port
             uri = New System.Uri(txtAVManager.Text + "/cv_api/writables")
@@ -564,14 +566,20 @@ skipme:
     End Sub
 
     ''' <summary>
-    ''' The handler wired to chkrefresh. txtrefresh must hold a number: "5" gives 5000 ms, and
-    ''' non-numeric text throws InvalidCastException on the conversion.
+    ''' The handler wired to chkrefresh. txtrefresh must hold a number of seconds: "5" gives
+    ''' 5000 ms. Zero, text that is no number and numbers too large for the timer are refused, and
+    ''' the current interval is kept.
     ''' </summary>
     Private Sub chkrefresh_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkrefresh.CheckedChanged
         If chkrefresh.CheckState = CheckState.Checked Then
             txtrefresh.Enabled = True
-            ' Zero or a negative result makes Timer.Interval throw ArgumentOutOfRangeException.
-            Timer1.Interval = txtrefresh.Text * 1000
+            Dim ms As Double = Val(txtrefresh.Text) * 1000
+            If ms < 1 Or ms > Integer.MaxValue Then
+                MsgBox("Please enter the number of seconds between refreshes.", vbExclamation + vbOKOnly, "Auto Refresh")
+                txtrefresh.Text = Timer1.Interval / 1000
+            Else
+                Timer1.Interval = ms
+            End If
             Timer1.Enabled = True
         ElseIf chkrefresh.CheckState = CheckState.Unchecked Then
             txtrefresh.Enabled = False

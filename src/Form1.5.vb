@@ -52,19 +52,19 @@ Partial Public Class Form1
                     sSize = InputBox("Enter the new size for " & OS.Text & vbCrLf & "Current Size is: " & OS.SubItems.Item(3).Text & " MB" & vbCrLf & vbCrLf & "Enter new size in MB", "Expand Writable Volume")
                     ' Val reads only the leading number, so blank input, Cancel or text gives 0
                     ' and is rejected here. For example, with a current size of 10240, "20480"
-                    ' passes and "abc" is rejected.
-                    If Val(sSize) < Val(OS.SubItems.Item(3).Text) Then
+                    ' passes and "10240" and "abc" are rejected.
+                    If Val(sSize) <= Val(OS.SubItems.Item(3).Text) Then
                         MsgBox("You must enter a size that is larger than the current size.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Too Small")
                         Exit Sub
                     End If
 
                     ' Column 9 holds the volume id. It goes into the URL-encoded volumes[]
-                    ' parameter, while the size goes into the URL exactly as typed.
+                    ' parameter, and the size as the number that Val read.
                     b = OS.SubItems.Item(9).Text
                     ' In Enzo mode the request goes to the primary IP on port 3443 as a POST, and
                     ' the handler ends after the first checked item.
                     If benzo Then
-                        u = "https://" & txtprimaryip.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & sSize & "&volumes%5B%5D=" & b
+                        u = "https://" & txtprimaryip.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
                         address = New Uri(u)
                         getdata(address, "application/json", "POST", "Expand_WV")
                         Exit Sub
@@ -73,10 +73,10 @@ Partial Public Class Form1
                         ' That text must therefore be scheme and host only, with no trailing path
                         ' or slash.
                         If smajorversion = "3" Then
-                            u = txtAVManager.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & sSize & "&volumes%5B%5D=" & b
+                            u = txtAVManager.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
                             address = New Uri(u)
                         Else
-                            u = txtAVManager.Text & "/cv_api/writables/grow?bg=0&size_mb=" & sSize & "&volumes%5B%5D=" & b
+                            u = txtAVManager.Text & "/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
                             address = New Uri(u)
                         End If
                         getdata(address, "application/json", "GET", "Expand_WV")

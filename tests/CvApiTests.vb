@@ -42,9 +42,9 @@ Public Class CvApiTests
                    UI.Answer(Sub() f.SearchToolStripMenuItem.PerformClick(), UI.Type("server_tail"))
                    Dim at = f.rtblog.Text.IndexOf("server_tail")
                    f.rtblog.Select(at, 11)
-                   Assert.Equal(Drawing.Color.Yellow, f.rtblog.SelectionColor)
+                   Assert.Equal(Drawing.Color.Red, f.rtblog.SelectionColor)
                    f.rtblog.Select(f.rtblog.Text.LastIndexOf("server_tail"), 11)
-                   Assert.Equal(Drawing.Color.Yellow, f.rtblog.SelectionColor)
+                   Assert.Equal(Drawing.Color.Red, f.rtblog.SelectionColor)
 
                    f.txtrefresh.Text = "1"
                    f.chkrefresh.Checked = True
@@ -57,6 +57,11 @@ Public Class CvApiTests
                    Loop
                    f.chkrefresh.Checked = False
                    Assert.NotEqual(before, f.rtblog.Text)
+                   f.txtrefresh.Text = "0"
+                   Assert.Equal({"Please enter the number of seconds between refreshes."}, UI.Answer(Sub() f.chkrefresh.Checked = True, UI.Press(DialogResult.OK)))
+                   Assert.Equal(1000, f.Timer1.Interval)
+                   Assert.Equal("1", f.txtrefresh.Text)
+                   f.chkrefresh.Checked = False
 
                    Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".log")
                    Dim seen = UI.Click(f.cmdExport, UI.SaveAs(file), UI.Press(DialogResult.OK))

@@ -53,6 +53,8 @@ Public Class WritableTests
                    UI.Check(f.lstWritables, "asmith!20!wv")
                    seen = UI.Click(f.cmdExpandWV, UI.Press(DialogResult.Yes), UI.Type("4096"), UI.Press(DialogResult.OK))
                    Assert.Equal("You must enter a size that is larger than the current size.", seen(2))
+                   seen = UI.Click(f.cmdExpandWV, UI.Press(DialogResult.Yes), UI.Type("5120"), UI.Press(DialogResult.OK))
+                   Assert.Equal("You must enter a size that is larger than the current size.", seen(2))
 
                    UI.Check(f.lstWritables)
                    Assert.Equal({"Please select a Writable Volume to Disable"}, UI.Click(f.cmddisableWV, UI.Press(DialogResult.OK)))
