@@ -35,9 +35,12 @@ Public Class dlgavlogin
             If connect_enzo2() = True Then
                 Form1.tabAV.Enabled = True
                 ' Fills senzoprimaryip and txtprimaryip from the last listed tenant's addresses.
-                ' An empty list leaves them unchanged. There is no error handling on this path, so
-                ' a failed request throws out of this handler.
-                get_dt_tenant()
+                ' An empty list, or a failed request, whose error is shown, leaves them unchanged.
+                Try
+                    get_dt_tenant()
+                Catch ex As Exception
+                    MsgBox("Error: " + ex.Message, MsgBoxStyle.Exclamation, "Error")
+                End Try
                 If Form1.senzoprimaryip <> "" Then
 
 
@@ -207,12 +210,12 @@ Public Class dlgavlogin
         Dim bytes As Byte()
 
 
-        sun = txtusername.Text
-        spw = txtpw.Text
+        sun = System.Web.HttpUtility.JavaScriptStringEncode(txtusername.Text)
+        spw = System.Web.HttpUtility.JavaScriptStringEncode(txtpw.Text)
         ' The password box is cleared after reading, so any later call in this dialog that reads
         ' txtpw gets an empty string.
         txtpw.Text = ""
-        sdomain = txtDomain.Text
+        sdomain = System.Web.HttpUtility.JavaScriptStringEncode(txtDomain.Text)
         sjson = "{" + Chr(34) + "domain" + Chr(34) + " : " + Chr(34) + sdomain + Chr(34) + " , " + Chr(34) + "username" + Chr(34) + " : " + Chr(34) + sun + Chr(34) + " , " + Chr(34) + "password" + Chr(34) + " : " + Chr(34) + spw + Chr(34) + "}"
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
 
@@ -249,10 +252,10 @@ Public Class dlgavlogin
         Dim bytes As Byte()
 
 
-        sun = txtusername.Text
+        sun = System.Web.HttpUtility.JavaScriptStringEncode(txtusername.Text)
 
-        spw = txtpw.Text
-        sdomain = txtDomain.Text
+        spw = System.Web.HttpUtility.JavaScriptStringEncode(txtpw.Text)
+        sdomain = System.Web.HttpUtility.JavaScriptStringEncode(txtDomain.Text)
         sjson = "{" + Chr(34) + "domain" + Chr(34) + " : " + Chr(34) + sdomain + Chr(34) + " , " + Chr(34) + "username" + Chr(34) + " : " + Chr(34) + sun + Chr(34) + " , " + Chr(34) + "password" + Chr(34) + " : " + Chr(34) + spw + Chr(34) + "}"
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
 
@@ -288,9 +291,9 @@ Public Class dlgavlogin
         Dim bytes As Byte()
 
 
-        sun = txtusername.Text
-        spw = txtpw.Text
-        sdomain = txtDomain.Text
+        sun = System.Web.HttpUtility.JavaScriptStringEncode(txtusername.Text)
+        spw = System.Web.HttpUtility.JavaScriptStringEncode(txtpw.Text)
+        sdomain = System.Web.HttpUtility.JavaScriptStringEncode(txtDomain.Text)
 
         sjson = "{" + Chr(34) + "domain" + Chr(34) + " : " + Chr(34) + sdomain + Chr(34) + " , " + Chr(34) + "username" + Chr(34) + " : " + Chr(34) + sun + Chr(34) + " , " + Chr(34) + "password" + Chr(34) + " : " + Chr(34) + spw + Chr(34) + "}"
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
@@ -331,9 +334,9 @@ Public Class dlgavlogin
         Dim bytes As Byte()
 
 
-        sun = txtusername.Text
-        spw = txtpw.Text
-        sdomain = txtDomain.Text
+        sun = System.Web.HttpUtility.JavaScriptStringEncode(txtusername.Text)
+        spw = System.Web.HttpUtility.JavaScriptStringEncode(txtpw.Text)
+        sdomain = System.Web.HttpUtility.JavaScriptStringEncode(txtDomain.Text)
 
         sjson = "{" + Chr(34) + "domain" + Chr(34) + " : " + Chr(34) + sdomain + Chr(34) + " , " + Chr(34) + "username" + Chr(34) + " : " + Chr(34) + sun + Chr(34) + " , " + Chr(34) + "password" + Chr(34) + " : " + Chr(34) + spw + Chr(34) + "}"
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
@@ -371,10 +374,10 @@ Public Class dlgavlogin
         Dim bytes As Byte()
 
 
-        sun = txtusername.Text
-        spw = txtpw.Text
+        sun = System.Web.HttpUtility.JavaScriptStringEncode(txtusername.Text)
+        spw = System.Web.HttpUtility.JavaScriptStringEncode(txtpw.Text)
         ' The domain is sent upper-cased only here. The other sign-in functions send it as typed.
-        sdomain = UCase(txtDomain.Text)
+        sdomain = System.Web.HttpUtility.JavaScriptStringEncode(UCase(txtDomain.Text))
         sjson = "{" + Chr(34) + "domain" + Chr(34) + " : " + Chr(34) + sdomain + Chr(34) + " , " + Chr(34) + "username" + Chr(34) + " : " + Chr(34) + sun + Chr(34) + " , " + Chr(34) + "password" + Chr(34) + " : " + Chr(34) + spw + Chr(34) + "}"
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
 
@@ -451,12 +454,14 @@ Public Class dlgavlogin
 
                 ' Error bodies are cut at the first colon. For {"message":"Bad password"} element
                 ' 1 is "Bad password"} and removing the last character leaves "Bad password" with
-                ' its quotes. Any text after a second colon is lost. A body with no colon makes
-                ' aresultmess(1) throw inside this Catch, and that exception leaves the function,
-                ' because the later Catch does not cover code inside this one.
+                ' its quotes. Any text after a second colon is lost. A body with no colon, or nothing
+                ' after it, shows the exception's own message.
                 Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = aresultmess(1)
-                smessage = smessage.Remove(smessage.Length - 1)
+                Dim smessage As String = exception.Message
+                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
+                    smessage = aresultmess(1)
+                    smessage = smessage.Remove(smessage.Length - 1)
+                End If
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
@@ -834,35 +839,40 @@ Public Class dlgavlogin
                     End If
 
 
-                    Dim requestWriter As Stream
-                    Dim req As HttpWebRequest
+                    Try
+                        Dim requestWriter As Stream
+                        Dim req As HttpWebRequest
 
-                    req = CType(WebRequest.Create(uri), HttpWebRequest)
-                    req.ContentType = contentType
-                    req.Method = method
-                    req.ContentLength = jsonDataBytes.Length
-                    req.CookieContainer = Form1.cookies
-                    req.ServerCertificateValidationCallback = AddressOf ServerCertificateValidationCallback
-                    requestWriter = req.GetRequestStream()
-                    requestWriter.Write(jsonDataBytes, 0, jsonDataBytes.Length)
-                    requestWriter.Close()
+                        req = CType(WebRequest.Create(uri), HttpWebRequest)
+                        req.ContentType = contentType
+                        req.Method = method
+                        req.ContentLength = jsonDataBytes.Length
+                        req.CookieContainer = Form1.cookies
+                        req.ServerCertificateValidationCallback = AddressOf ServerCertificateValidationCallback
+                        requestWriter = req.GetRequestStream()
+                        requestWriter.Write(jsonDataBytes, 0, jsonDataBytes.Length)
+                        requestWriter.Close()
 
-                    response = CType(req.GetResponse(), HttpWebResponse)
+                        response = CType(req.GetResponse(), HttpWebResponse)
 
-                    Dim dataStream As Stream = req.GetResponse().GetResponseStream()
-                    Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
-                    Dim myCookie As Cookie
+                        Dim dataStream As Stream = req.GetResponse().GetResponseStream()
+                        Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
+                        Dim myCookie As Cookie
 
-                    While (myCookieEnum.MoveNext)
-                        myCookie = myCookieEnum.Current
-                        Form1.ssession = myCookie.ToString
-                    End While
+                        While (myCookieEnum.MoveNext)
+                            myCookie = myCookieEnum.Current
+                            Form1.sav3session = myCookie.ToString
+                        End While
 
-                    Dim reader As New StreamReader(dataStream)
-                    result = reader.ReadToEnd()
-                    reader.Close()
-                    response.Close()
-                    Return "Success"
+                        Dim reader As New StreamReader(dataStream)
+                        result = reader.ReadToEnd()
+                        reader.Close()
+                        response.Close()
+                        Return "Success"
+                    Catch exception1 As WebException
+                        ' A failed retry goes through the same checks below as a first failure.
+                        exception = exception1
+                    End Try
                 End If
 
             End If
@@ -879,9 +889,11 @@ Public Class dlgavlogin
                 ' Same colon cut as the other error handlers: only the text between the first and
                 ' second colon is shown.
                 Dim aresultmess1 As Array = Split(responseContent, ":")
-                Dim smessage As String = aresultmess1(1)
-
-                smessage = smessage.Remove(smessage.Length - 1)
+                Dim smessage As String = exception.Message
+                If UBound(aresultmess1) > 0 AndAlso Len(aresultmess1(1)) > 0 Then
+                    smessage = aresultmess1(1)
+                    smessage = smessage.Remove(smessage.Length - 1)
+                End If
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
                 Return "Failed"
@@ -1003,12 +1015,13 @@ Public Class dlgavlogin
             req.ContentLength = jsonDataBytes.Length
             req.CookieContainer = Form1.cookies
             req.Host = "cloud.horizon.vmware.com"
-            req.UserAgent = "User-Agent:Mozilla/5.0 (Macintosh; Intel Mac OS X 10.11; rv:46.0) Gecko/20100101 Firefox/46.0"
+            req.UserAgent = "Mozilla/5.0 (Macintosh; Intel Mac OS X 10.11; rv:46.0) Gecko/20100101 Firefox/46.0"
             req.Accept = "application/json, text/plain, */*"
             req.Referer = "https://cloud.horizon.vmware.com/horizonadmin"
             req.KeepAlive = True
             req.Headers.Add("Accept-Language:en-US,en;q=0.5")
-            req.Headers.Add("Accept-Encoding:gzip, deflate, br")
+            req.Headers.Add("Accept-Encoding:gzip, deflate")
+            req.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
             req.Headers.Add("Cache-Control:no-Cache")
             req.Headers.Add("accept-version:<1")
             req.Headers.Add("x-xmp-csrf:null")
@@ -1101,11 +1114,13 @@ Public Class dlgavlogin
                 Dim responseContent As String = responseStream.ReadToEnd
 
 
-                ' Same colon cut as for 400 below. A body with no colon throws out of this
-                ' function.
+                ' Same colon cut as for 400 below.
                 Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = aresultmess(1)
-                smessage = smessage.Remove(smessage.Length - 1)
+                Dim smessage As String = exception.Message
+                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
+                    smessage = aresultmess(1)
+                    smessage = smessage.Remove(smessage.Length - 1)
+                End If
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
@@ -1118,8 +1133,11 @@ Public Class dlgavlogin
 
                 ' Same colon cut as for 401 above.
                 Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = aresultmess(1)
-                smessage = smessage.Remove(smessage.Length - 1)
+                Dim smessage As String = exception.Message
+                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
+                    smessage = aresultmess(1)
+                    smessage = smessage.Remove(smessage.Length - 1)
+                End If
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")

@@ -91,7 +91,8 @@ Public Class dlgenzo
             request.Referer = "https://cloud.horizon.vmware.com/login/?redirect_uri=/horizonadmin"
             request.KeepAlive = True
             request.Headers.Add("Accept-Language:en-US,en;q=0.5")
-            request.Headers.Add("Accept-Encoding:gzip, deflate, br")
+            request.Headers.Add("Accept-Encoding:gzip, deflate")
+            request.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
 
             Dim requestStream As Stream = request.GetRequestStream()
             requestStream.Write(jsonDataBytes, 0, jsonDataBytes.Length)
@@ -171,13 +172,14 @@ Public Class dlgenzo
             request.ContentLength = jsonDataBytes.Length
             request.CookieContainer = Form1.cookies
             request.Host = "cloud.horizon.vmware.com"
-            request.UserAgent = "User-Agent:Mozilla/5.0 (Macintosh; Intel Mac OS X 10.11; rv:46.0) Gecko/20100101 Firefox/46.0"
+            request.UserAgent = "Mozilla/5.0 (Macintosh; Intel Mac OS X 10.11; rv:46.0) Gecko/20100101 Firefox/46.0"
             request.Accept = "*/*"
             ' The Referer carries the redemption token as a code query parameter.
             request.Referer = "https://cloud.horizon.vmware.com/horizonadmin/?code=" & Form1.sredemptiontoken
             request.KeepAlive = True
             request.Headers.Add("Accept-Language:en-US,en;q=0.5")
-            request.Headers.Add("Accept-Encoding:gzip, deflate, br")
+            request.Headers.Add("Accept-Encoding:gzip, deflate")
+            request.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
 
             Dim requestStream As Stream = request.GetRequestStream()
             requestStream.Write(jsonDataBytes, 0, jsonDataBytes.Length)
@@ -207,11 +209,13 @@ Public Class dlgenzo
                 Dim content As String = stream.ReadToEnd()
                 ' This takes the text after the first colon and drops its last character. For
                 ' example, {"message":"Bad"} yields "Bad" with its quotes kept. A body with no
-                ' colon makes response(1) throw from inside this Catch block, and that exception
-                ' leaves this function.
+                ' colon, or nothing after it, shows the exception's own message.
                 Dim response As Array = Split(content, ":")
-                Dim message As String = response(1)
-                message = message.Remove(message.Length - 1)
+                Dim message As String = ex.Message
+                If UBound(response) > 0 AndAlso Len(response(1)) > 0 Then
+                    message = response(1)
+                    message = message.Remove(message.Length - 1)
+                End If
                 MsgBox("Error Logging into App Volumes Manager: " & vbNewLine & message, MsgBoxStyle.Exclamation, "Error")
                 Return "Failed"
             Else

@@ -11,6 +11,7 @@ Imports System.Text.Json.Nodes
 Imports Microsoft.AspNetCore.Builder
 Imports Microsoft.AspNetCore.Hosting
 Imports Microsoft.AspNetCore.Http
+Imports Microsoft.Extensions.DependencyInjection
 Imports Microsoft.Extensions.Logging
 
 Module Program
@@ -41,7 +42,10 @@ Module Program
                     o.Listen(IPAddress.IPv6Loopback, port, Sub(l) l.UseHttps(cert))
                 Next
             End Sub)
+        ' Like a web server, it compresses a reply when the request asks for that.
+        builder.Services.AddResponseCompression(Sub(o) o.EnableForHttps = True)
         Dim app = builder.Build()
+        app.UseResponseCompression()
         app.Run(AddressOf Handle)
         System.Console.WriteLine("stand-in server " & S(data, "version") & " on " & String.Join(", ", ports))
         app.Run()

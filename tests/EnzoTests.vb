@@ -27,7 +27,10 @@ Public Class EnzoTests
                    Assert.True(f.chkEnzo.Checked)
                    Assert.Equal("https://" & New Uri(f.txtAVManager.Text).Host, f.txtAVManager.Text)
                    Dim cloudlogin = MyProject.Forms.dlgenzo.Text
-                   Dim seen = UI.Click(f.cmdlogin, CloudSignIn("CloudPass1"), Stand_in.SignIn())
+                   Dim seen = UI.Click(f.cmdlogin, Sub(d)
+                                                       CloudSignIn("CloudPass1")(d)
+                                                       If d.Visible Then d.DialogResult = DialogResult.Cancel
+                                                   End Sub, Stand_in.SignIn())
                    Assert.Equal({cloudlogin, "Login to Enzo Instance"}, seen)
                    Assert.True(f.benzo)
                    Assert.Equal("127.0.0.1", f.txtprimaryip.Text)

@@ -21,10 +21,19 @@ Public Class SignInTests
                    Assert.NotEqual("", f.sav3session)
                    Assert.EndsWith(" Version: 3.0.1-1234", f.statusstrip.Text)
                    Assert.True(f.imgconnected.Visible)
-                   ' A later start trusts the saved hash without asking.
+                   ' The later calls accept only a trusted certificate too.
+                   Dim stub As New Security.Cryptography.X509Certificates.X509Certificate2("/tmp/avtoolbox-stub/server.crt")
+                   Assert.True(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
+                   f.atrustedcerts.Clear()
+                   Assert.False(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
+                   ' A later start trusts the saved hash without asking; quotes and backslashes in a
+                   ' password reach the server as typed.
                    f = UI.MainForm(restart:=True)
                    MyProject.Forms.dlgavlogin = Nothing
-                   seen = UI.Click(f.cmdlogin, Stand_in.SignIn())
+                   seen = UI.Click(f.cmdlogin, Sub(d)
+                                                   Stand_in.SignIn("Pa""ss\1", "ops")(d)
+                                                   If d.Visible Then d.DialogResult = DialogResult.Cancel
+                                               End Sub)
                    Assert.Equal({login}, seen)
                    Assert.True(f.tabAV.Enabled)
                End Sub)

@@ -157,11 +157,11 @@ Public Module Stand_in
     End Function
 
     ''' <summary>Answers the sign-in dialog with the stand-in's user.</summary>
-    Public Function SignIn(Optional password As String = "Secret1") As Action(Of Form)
+    Public Function SignIn(Optional password As String = "Secret1", Optional user As String = "admin") As Action(Of Form)
         Return Sub(f)
                    Dim d = DirectCast(f, dlgavlogin)
                    d.txtDomain.Text = "EVTETO"
-                   d.txtusername.Text = "admin"
+                   d.txtusername.Text = user
                    d.txtpw.Text = password
                    d.OK_Button.PerformClick()
                End Sub
