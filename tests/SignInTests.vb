@@ -22,7 +22,7 @@ Public Class SignInTests
                    Assert.EndsWith(" Version: 3.0.1-1234", f.statusstrip.Text)
                    Assert.True(f.imgconnected.Visible)
                    ' The later calls accept only a trusted certificate too.
-                   Dim stub As New Security.Cryptography.X509Certificates.X509Certificate2("/tmp/avtoolbox-stub/server.crt")
+                   Dim stub = Stand_in.StubCert()
                    Assert.True(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
                    f.atrustedcerts.Clear()
                    Assert.False(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))

@@ -152,8 +152,12 @@ Public Module UI
 End Module
 
 Public Module Stand_in
+    Public Function StubCert() As System.Security.Cryptography.X509Certificates.X509Certificate2
+        Return New System.Security.Cryptography.X509Certificates.X509Certificate2("/tmp/avtoolbox-stub/server.crt")
+    End Function
+
     Public Function StubCertHash() As String
-        Return New System.Security.Cryptography.X509Certificates.X509Certificate2("/tmp/avtoolbox-stub/server.crt").GetCertHashString()
+        Return StubCert().GetCertHashString()
     End Function
 
     ''' <summary>Answers the sign-in dialog with the stand-in's user.</summary>
