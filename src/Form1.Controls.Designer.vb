@@ -12,11 +12,11 @@ Partial Class Form1
     Friend WithEvents statusstrip As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents statuslastupdated As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
-    Friend WithEvents tabavtoolbox As System.Windows.Forms.TabPage
+    Friend WithEvents tabAppStacks As System.Windows.Forms.TabPage
     Friend WithEvents cmdGetAS As System.Windows.Forms.Button
     Friend WithEvents lstAS As System.Windows.Forms.ListView
     Friend WithEvents AppStack As System.Windows.Forms.ColumnHeader
-    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents tabLogs As System.Windows.Forms.TabPage
     Friend WithEvents chktail As System.Windows.Forms.CheckBox
     Friend WithEvents cmdrefreshlogs As System.Windows.Forms.Button
     Friend WithEvents cmdExport As System.Windows.Forms.Button
@@ -28,9 +28,9 @@ Partial Class Form1
     Friend WithEvents cmdlogin As System.Windows.Forms.Button
     Friend WithEvents txtAVManager As System.Windows.Forms.TextBox
     Friend WithEvents lblAVManager As System.Windows.Forms.Label
-    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
-    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents tabOnline As System.Windows.Forms.TabPage
+    Friend WithEvents tabWritables As System.Windows.Forms.TabPage
+    Friend WithEvents tabAttachments As System.Windows.Forms.TabPage
     Friend WithEvents cmdDeleteAS As System.Windows.Forms.Button
     Friend WithEvents Apps As System.Windows.Forms.ColumnHeader
     Friend WithEvents Modified As System.Windows.Forms.ColumnHeader

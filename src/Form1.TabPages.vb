@@ -86,10 +86,10 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TabPage3_Enter(sender As Object, e As EventArgs) Handles TabPage3.Enter
+    Private Sub tabOnline_Enter(sender As Object, e As EventArgs) Handles tabOnline.Enter
         ' Mono raises a page's Enter again each time focus moves between the page's own
         ' controls; this page and the others skip it, and load when they are opened.
-        If TabPage3.Contains(ActiveControl) Then Exit Sub
+        If tabOnline.Contains(ActiveControl) Then Exit Sub
         ' Without a tenant none of the cv_api tabs are queried.
         If bnotenant Then
             Exit Sub
@@ -114,8 +114,8 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub TabPage4_Enter(sender As Object, e As EventArgs) Handles TabPage4.Enter
-        If TabPage4.Contains(ActiveControl) Then Exit Sub
+    Private Sub tabWritables_Enter(sender As Object, e As EventArgs) Handles tabWritables.Enter
+        If tabWritables.Contains(ActiveControl) Then Exit Sub
         If bnotenant Then
             Exit Sub
         End If
@@ -145,7 +145,7 @@ Partial Public Class Form1
         tabAV.Enabled = False
 
         bbadcert = False
-        imginitalcert.Visible = True
+        imginitialcert.Visible = True
         imgbadcert.Visible = False
         imggoodcert.Visible = False
 
@@ -198,8 +198,8 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub tabavtoolbox_Enter(sender As Object, e As EventArgs) Handles tabavtoolbox.Enter
-        If tabavtoolbox.Contains(ActiveControl) Then Exit Sub
+    Private Sub tabAppStacks_Enter(sender As Object, e As EventArgs) Handles tabAppStacks.Enter
+        If tabAppStacks.Contains(ActiveControl) Then Exit Sub
         ' Version 2 managers have no /xmp/workspace endpoints, so the tab is left untouched.
         If smajorversion = "2" Then
             Exit Sub
@@ -211,8 +211,8 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TabPage5_Enter(sender As Object, e As EventArgs) Handles TabPage5.Enter
-        If TabPage5.Contains(ActiveControl) Then Exit Sub
+    Private Sub tabAttachments_Enter(sender As Object, e As EventArgs) Handles tabAttachments.Enter
+        If tabAttachments.Contains(ActiveControl) Then Exit Sub
         If bnotenant Then
             Exit Sub
         End If
@@ -261,8 +261,8 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TabPage6_Enter(sender As Object, e As EventArgs) Handles TabPage6.Enter
-        If TabPage6.Contains(ActiveControl) Then Exit Sub
+    Private Sub tabApplications_Enter(sender As Object, e As EventArgs) Handles tabApplications.Enter
+        If tabApplications.Contains(ActiveControl) Then Exit Sub
 
         If smajorversion = "2" Then
             Exit Sub
@@ -292,7 +292,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub imgCert_Click(sender As Object, e As EventArgs) Handles imginitalcert.Click
+    Private Sub imgCert_Click(sender As Object, e As EventArgs) Handles imginitialcert.Click
 
     End Sub
 End Class

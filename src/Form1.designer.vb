@@ -21,7 +21,7 @@ Partial Class Form1
         Me.statusstrip = New System.Windows.Forms.ToolStripStatusLabel()
         Me.statuslastupdated = New System.Windows.Forms.ToolStripStatusLabel()
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
-        Me.tabavtoolbox = New System.Windows.Forms.TabPage()
+        Me.tabAppStacks = New System.Windows.Forms.TabPage()
         Me.ChkdeleteVMDK = New System.Windows.Forms.CheckBox()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.lblnoas = New System.Windows.Forms.Label()
@@ -36,7 +36,7 @@ Partial Class Form1
         Me.OScol = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ShowInstalledApplicationsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.TabPage1 = New System.Windows.Forms.TabPage()
+        Me.tabLogs = New System.Windows.Forms.TabPage()
         Me.lbllogsnotenant = New System.Windows.Forms.Label()
         Me.Label10 = New System.Windows.Forms.Label()
         Me.chktail = New System.Windows.Forms.CheckBox()
@@ -47,7 +47,7 @@ Partial Class Form1
         Me.rtblog = New System.Windows.Forms.RichTextBox()
         Me.chkrefresh = New System.Windows.Forms.CheckBox()
         Me.tabAV = New System.Windows.Forms.TabControl()
-        Me.TabPage3 = New System.Windows.Forms.TabPage()
+        Me.tabOnline = New System.Windows.Forms.TabPage()
         Me.lblonlinenotenant = New System.Windows.Forms.Label()
         Me.lblnoonline = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -58,7 +58,7 @@ Partial Class Form1
         Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader4 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader5 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
-        Me.TabPage4 = New System.Windows.Forms.TabPage()
+        Me.tabWritables = New System.Windows.Forms.TabPage()
         Me.lblwvnotenant = New System.Windows.Forms.Label()
         Me.cmddisableWV = New System.Windows.Forms.Button()
         Me.cmdenablewv = New System.Windows.Forms.Button()
@@ -78,7 +78,7 @@ Partial Class Form1
         Me.ColumnHeader18 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader19 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader21 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
-        Me.TabPage5 = New System.Windows.Forms.TabPage()
+        Me.tabAttachments = New System.Windows.Forms.TabPage()
         Me.lblattachnotenant = New System.Windows.Forms.Label()
         Me.lblnoattachments = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -106,7 +106,7 @@ Partial Class Form1
         Me.ColumnHeader25 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ContextMenuStrip3 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ViewAssignmentDetailsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.TabPage6 = New System.Windows.Forms.TabPage()
+        Me.tabApplications = New System.Windows.Forms.TabPage()
         Me.lblappsnoav3 = New System.Windows.Forms.Label()
         Me.lblnoapps = New System.Windows.Forms.Label()
         Me.cmdGetApplications = New System.Windows.Forms.Button()
@@ -127,7 +127,7 @@ Partial Class Form1
         Me.lblPrimaryIP = New System.Windows.Forms.Label()
         Me.chkEnzo = New System.Windows.Forms.CheckBox()
         Me.imginitialcertTA = New System.Windows.Forms.PictureBox()
-        Me.imginitalcert = New System.Windows.Forms.PictureBox()
+        Me.imginitialcert = New System.Windows.Forms.PictureBox()
         Me.imgdisconnected = New System.Windows.Forms.PictureBox()
         Me.imgconnected = New System.Windows.Forms.PictureBox()
         Me.imgbadcert = New System.Windows.Forms.PictureBox()
@@ -140,18 +140,18 @@ Partial Class Form1
         Me.ContextMenuStrip1.SuspendLayout()
         Me.MenuStrip1.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
-        Me.tabavtoolbox.SuspendLayout()
+        Me.tabAppStacks.SuspendLayout()
         Me.ContextMenuStrip2.SuspendLayout()
-        Me.TabPage1.SuspendLayout()
+        Me.tabLogs.SuspendLayout()
         Me.tabAV.SuspendLayout()
-        Me.TabPage3.SuspendLayout()
-        Me.TabPage4.SuspendLayout()
-        Me.TabPage5.SuspendLayout()
+        Me.tabOnline.SuspendLayout()
+        Me.tabWritables.SuspendLayout()
+        Me.tabAttachments.SuspendLayout()
         Me.Assignments.SuspendLayout()
         Me.ContextMenuStrip3.SuspendLayout()
-        Me.TabPage6.SuspendLayout()
+        Me.tabApplications.SuspendLayout()
         CType(Me.imginitialcertTA, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.imginitalcert, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.imginitialcert, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.imgdisconnected, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.imgconnected, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.imgbadcert, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -232,23 +232,23 @@ Partial Class Form1
         Me.StatusStrip1.TabIndex = 13
         Me.StatusStrip1.Text = "StatusStrip1"
         '
-        'tabavtoolbox
+        'tabAppStacks
         '
-        Me.tabavtoolbox.BackColor = System.Drawing.SystemColors.Control
-        Me.tabavtoolbox.Controls.Add(Me.ChkdeleteVMDK)
-        Me.tabavtoolbox.Controls.Add(Me.Label6)
-        Me.tabavtoolbox.Controls.Add(Me.lblnoas)
-        Me.tabavtoolbox.Controls.Add(Me.lblnoAV3)
-        Me.tabavtoolbox.Controls.Add(Me.Label2)
-        Me.tabavtoolbox.Controls.Add(Me.cmdDeleteAS)
-        Me.tabavtoolbox.Controls.Add(Me.cmdGetAS)
-        Me.tabavtoolbox.Controls.Add(Me.lstAS)
-        Me.tabavtoolbox.Location = New System.Drawing.Point(4, 22)
-        Me.tabavtoolbox.Name = "tabavtoolbox"
-        Me.tabavtoolbox.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabavtoolbox.Size = New System.Drawing.Size(892, 480)
-        Me.tabavtoolbox.TabIndex = 1
-        Me.tabavtoolbox.Text = "View / Delete AppStacks"
+        Me.tabAppStacks.BackColor = System.Drawing.SystemColors.Control
+        Me.tabAppStacks.Controls.Add(Me.ChkdeleteVMDK)
+        Me.tabAppStacks.Controls.Add(Me.Label6)
+        Me.tabAppStacks.Controls.Add(Me.lblnoas)
+        Me.tabAppStacks.Controls.Add(Me.lblnoAV3)
+        Me.tabAppStacks.Controls.Add(Me.Label2)
+        Me.tabAppStacks.Controls.Add(Me.cmdDeleteAS)
+        Me.tabAppStacks.Controls.Add(Me.cmdGetAS)
+        Me.tabAppStacks.Controls.Add(Me.lstAS)
+        Me.tabAppStacks.Location = New System.Drawing.Point(4, 22)
+        Me.tabAppStacks.Name = "tabAppStacks"
+        Me.tabAppStacks.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabAppStacks.Size = New System.Drawing.Size(892, 480)
+        Me.tabAppStacks.TabIndex = 1
+        Me.tabAppStacks.Text = "View / Delete AppStacks"
         '
         'ChkdeleteVMDK
         '
@@ -374,24 +374,24 @@ Partial Class Form1
         Me.ShowInstalledApplicationsToolStripMenuItem.Size = New System.Drawing.Size(204, 22)
         Me.ShowInstalledApplicationsToolStripMenuItem.Text = "Show Installed Applications"
         '
-        'TabPage1
+        'tabLogs
         '
-        Me.TabPage1.BackColor = System.Drawing.SystemColors.Control
-        Me.TabPage1.Controls.Add(Me.lbllogsnotenant)
-        Me.TabPage1.Controls.Add(Me.Label10)
-        Me.TabPage1.Controls.Add(Me.chktail)
-        Me.TabPage1.Controls.Add(Me.cmdrefreshlogs)
-        Me.TabPage1.Controls.Add(Me.cmdExport)
-        Me.TabPage1.Controls.Add(Me.Label1)
-        Me.TabPage1.Controls.Add(Me.txtrefresh)
-        Me.TabPage1.Controls.Add(Me.rtblog)
-        Me.TabPage1.Controls.Add(Me.chkrefresh)
-        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage1.Name = "TabPage1"
-        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage1.Size = New System.Drawing.Size(892, 480)
-        Me.TabPage1.TabIndex = 0
-        Me.TabPage1.Text = "App Volumes Logs"
+        Me.tabLogs.BackColor = System.Drawing.SystemColors.Control
+        Me.tabLogs.Controls.Add(Me.lbllogsnotenant)
+        Me.tabLogs.Controls.Add(Me.Label10)
+        Me.tabLogs.Controls.Add(Me.chktail)
+        Me.tabLogs.Controls.Add(Me.cmdrefreshlogs)
+        Me.tabLogs.Controls.Add(Me.cmdExport)
+        Me.tabLogs.Controls.Add(Me.Label1)
+        Me.tabLogs.Controls.Add(Me.txtrefresh)
+        Me.tabLogs.Controls.Add(Me.rtblog)
+        Me.tabLogs.Controls.Add(Me.chkrefresh)
+        Me.tabLogs.Location = New System.Drawing.Point(4, 22)
+        Me.tabLogs.Name = "tabLogs"
+        Me.tabLogs.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabLogs.Size = New System.Drawing.Size(892, 480)
+        Me.tabLogs.TabIndex = 0
+        Me.tabLogs.Text = "App Volumes Logs"
         '
         'lbllogsnotenant
         '
@@ -487,13 +487,13 @@ Partial Class Form1
         '
         'tabAV
         '
-        Me.tabAV.Controls.Add(Me.TabPage3)
-        Me.tabAV.Controls.Add(Me.TabPage1)
-        Me.tabAV.Controls.Add(Me.tabavtoolbox)
-        Me.tabAV.Controls.Add(Me.TabPage4)
-        Me.tabAV.Controls.Add(Me.TabPage5)
+        Me.tabAV.Controls.Add(Me.tabOnline)
+        Me.tabAV.Controls.Add(Me.tabLogs)
+        Me.tabAV.Controls.Add(Me.tabAppStacks)
+        Me.tabAV.Controls.Add(Me.tabWritables)
+        Me.tabAV.Controls.Add(Me.tabAttachments)
         Me.tabAV.Controls.Add(Me.Assignments)
-        Me.tabAV.Controls.Add(Me.TabPage6)
+        Me.tabAV.Controls.Add(Me.tabApplications)
         Me.tabAV.Enabled = False
         Me.tabAV.Location = New System.Drawing.Point(5, 92)
         Me.tabAV.Name = "tabAV"
@@ -501,20 +501,20 @@ Partial Class Form1
         Me.tabAV.Size = New System.Drawing.Size(900, 506)
         Me.tabAV.TabIndex = 15
         '
-        'TabPage3
+        'tabOnline
         '
-        Me.TabPage3.BackColor = System.Drawing.SystemColors.Control
-        Me.TabPage3.Controls.Add(Me.lblonlinenotenant)
-        Me.TabPage3.Controls.Add(Me.lblnoonline)
-        Me.TabPage3.Controls.Add(Me.Label4)
-        Me.TabPage3.Controls.Add(Me.cmdGetOnline)
-        Me.TabPage3.Controls.Add(Me.lstOnline)
-        Me.TabPage3.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage3.Name = "TabPage3"
-        Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage3.Size = New System.Drawing.Size(892, 480)
-        Me.TabPage3.TabIndex = 2
-        Me.TabPage3.Text = "Online Entities"
+        Me.tabOnline.BackColor = System.Drawing.SystemColors.Control
+        Me.tabOnline.Controls.Add(Me.lblonlinenotenant)
+        Me.tabOnline.Controls.Add(Me.lblnoonline)
+        Me.tabOnline.Controls.Add(Me.Label4)
+        Me.tabOnline.Controls.Add(Me.cmdGetOnline)
+        Me.tabOnline.Controls.Add(Me.lstOnline)
+        Me.tabOnline.Location = New System.Drawing.Point(4, 22)
+        Me.tabOnline.Name = "tabOnline"
+        Me.tabOnline.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabOnline.Size = New System.Drawing.Size(892, 480)
+        Me.tabOnline.TabIndex = 2
+        Me.tabOnline.Text = "Online Entities"
         '
         'lblonlinenotenant
         '
@@ -599,24 +599,24 @@ Partial Class Form1
         Me.ColumnHeader5.Text = "Duration"
         Me.ColumnHeader5.Width = 137
         '
-        'TabPage4
+        'tabWritables
         '
-        Me.TabPage4.BackColor = System.Drawing.SystemColors.Control
-        Me.TabPage4.Controls.Add(Me.lblwvnotenant)
-        Me.TabPage4.Controls.Add(Me.cmddisableWV)
-        Me.TabPage4.Controls.Add(Me.cmdenablewv)
-        Me.TabPage4.Controls.Add(Me.lblnowv)
-        Me.TabPage4.Controls.Add(Me.Label5)
-        Me.TabPage4.Controls.Add(Me.cmdExpandWV)
-        Me.TabPage4.Controls.Add(Me.cmdDeleteWV)
-        Me.TabPage4.Controls.Add(Me.cmdGetWritables)
-        Me.TabPage4.Controls.Add(Me.lstWritables)
-        Me.TabPage4.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage4.Name = "TabPage4"
-        Me.TabPage4.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage4.Size = New System.Drawing.Size(892, 480)
-        Me.TabPage4.TabIndex = 3
-        Me.TabPage4.Text = "Writable Volumes"
+        Me.tabWritables.BackColor = System.Drawing.SystemColors.Control
+        Me.tabWritables.Controls.Add(Me.lblwvnotenant)
+        Me.tabWritables.Controls.Add(Me.cmddisableWV)
+        Me.tabWritables.Controls.Add(Me.cmdenablewv)
+        Me.tabWritables.Controls.Add(Me.lblnowv)
+        Me.tabWritables.Controls.Add(Me.Label5)
+        Me.tabWritables.Controls.Add(Me.cmdExpandWV)
+        Me.tabWritables.Controls.Add(Me.cmdDeleteWV)
+        Me.tabWritables.Controls.Add(Me.cmdGetWritables)
+        Me.tabWritables.Controls.Add(Me.lstWritables)
+        Me.tabWritables.Location = New System.Drawing.Point(4, 22)
+        Me.tabWritables.Name = "tabWritables"
+        Me.tabWritables.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabWritables.Size = New System.Drawing.Size(892, 480)
+        Me.tabWritables.TabIndex = 3
+        Me.tabWritables.Text = "Writable Volumes"
         '
         'lblwvnotenant
         '
@@ -762,20 +762,20 @@ Partial Class Form1
         Me.ColumnHeader21.Text = "id"
         Me.ColumnHeader21.Width = 0
         '
-        'TabPage5
+        'tabAttachments
         '
-        Me.TabPage5.BackColor = System.Drawing.SystemColors.Control
-        Me.TabPage5.Controls.Add(Me.lblattachnotenant)
-        Me.TabPage5.Controls.Add(Me.lblnoattachments)
-        Me.TabPage5.Controls.Add(Me.Label3)
-        Me.TabPage5.Controls.Add(Me.cmdgetAttachments)
-        Me.TabPage5.Controls.Add(Me.lstAttachments)
-        Me.TabPage5.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage5.Name = "TabPage5"
-        Me.TabPage5.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage5.Size = New System.Drawing.Size(892, 480)
-        Me.TabPage5.TabIndex = 4
-        Me.TabPage5.Text = "Attachments"
+        Me.tabAttachments.BackColor = System.Drawing.SystemColors.Control
+        Me.tabAttachments.Controls.Add(Me.lblattachnotenant)
+        Me.tabAttachments.Controls.Add(Me.lblnoattachments)
+        Me.tabAttachments.Controls.Add(Me.Label3)
+        Me.tabAttachments.Controls.Add(Me.cmdgetAttachments)
+        Me.tabAttachments.Controls.Add(Me.lstAttachments)
+        Me.tabAttachments.Location = New System.Drawing.Point(4, 22)
+        Me.tabAttachments.Name = "tabAttachments"
+        Me.tabAttachments.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabAttachments.Size = New System.Drawing.Size(892, 480)
+        Me.tabAttachments.TabIndex = 4
+        Me.tabAttachments.Text = "Attachments"
         '
         'lblattachnotenant
         '
@@ -999,20 +999,20 @@ Partial Class Form1
         Me.ViewAssignmentDetailsToolStripMenuItem.Size = New System.Drawing.Size(189, 22)
         Me.ViewAssignmentDetailsToolStripMenuItem.Text = "View Assignment Details"
         '
-        'TabPage6
+        'tabApplications
         '
-        Me.TabPage6.BackColor = System.Drawing.SystemColors.Control
-        Me.TabPage6.Controls.Add(Me.lblappsnoav3)
-        Me.TabPage6.Controls.Add(Me.lblnoapps)
-        Me.TabPage6.Controls.Add(Me.cmdGetApplications)
-        Me.TabPage6.Controls.Add(Me.Label11)
-        Me.TabPage6.Controls.Add(Me.lstapps)
-        Me.TabPage6.Location = New System.Drawing.Point(4, 22)
-        Me.TabPage6.Name = "TabPage6"
-        Me.TabPage6.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage6.Size = New System.Drawing.Size(892, 480)
-        Me.TabPage6.TabIndex = 6
-        Me.TabPage6.Text = "Applications"
+        Me.tabApplications.BackColor = System.Drawing.SystemColors.Control
+        Me.tabApplications.Controls.Add(Me.lblappsnoav3)
+        Me.tabApplications.Controls.Add(Me.lblnoapps)
+        Me.tabApplications.Controls.Add(Me.cmdGetApplications)
+        Me.tabApplications.Controls.Add(Me.Label11)
+        Me.tabApplications.Controls.Add(Me.lstapps)
+        Me.tabApplications.Location = New System.Drawing.Point(4, 22)
+        Me.tabApplications.Name = "tabApplications"
+        Me.tabApplications.Padding = New System.Windows.Forms.Padding(3)
+        Me.tabApplications.Size = New System.Drawing.Size(892, 480)
+        Me.tabApplications.TabIndex = 6
+        Me.tabApplications.Text = "Applications"
         '
         'lblappsnoav3
         '
@@ -1182,14 +1182,14 @@ Partial Class Form1
         Me.imginitialcertTA.TabStop = False
         Me.imginitialcertTA.Visible = False
         '
-        'imginitalcert
+        'imginitialcert
         '
-        Me.imginitalcert.Image = My.Resources.Resources.stock_lock_open
-        Me.imginitalcert.Location = New System.Drawing.Point(370, 43)
-        Me.imginitalcert.Name = "imginitalcert"
-        Me.imginitalcert.Size = New System.Drawing.Size(27, 21)
-        Me.imginitalcert.TabIndex = 45
-        Me.imginitalcert.TabStop = False
+        Me.imginitialcert.Image = My.Resources.Resources.stock_lock_open
+        Me.imginitialcert.Location = New System.Drawing.Point(370, 43)
+        Me.imginitialcert.Name = "imginitialcert"
+        Me.imginitialcert.Size = New System.Drawing.Size(27, 21)
+        Me.imginitialcert.TabIndex = 45
+        Me.imginitialcert.TabStop = False
         '
         'imgdisconnected
         '
@@ -1264,7 +1264,7 @@ Partial Class Form1
         Me.Controls.Add(Me.imggoodcert)
         Me.Controls.Add(Me.imgbadcert)
         Me.Controls.Add(Me.imginitialcertTA)
-        Me.Controls.Add(Me.imginitalcert)
+        Me.Controls.Add(Me.imginitialcert)
         Me.Controls.Add(Me.chkEnzo)
         Me.Controls.Add(Me.lblPrimaryIP)
         Me.Controls.Add(Me.txtprimaryip)
@@ -1288,25 +1288,25 @@ Partial Class Form1
         Me.MenuStrip1.PerformLayout()
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
-        Me.tabavtoolbox.ResumeLayout(False)
-        Me.tabavtoolbox.PerformLayout()
+        Me.tabAppStacks.ResumeLayout(False)
+        Me.tabAppStacks.PerformLayout()
         Me.ContextMenuStrip2.ResumeLayout(False)
-        Me.TabPage1.ResumeLayout(False)
-        Me.TabPage1.PerformLayout()
+        Me.tabLogs.ResumeLayout(False)
+        Me.tabLogs.PerformLayout()
         Me.tabAV.ResumeLayout(False)
-        Me.TabPage3.ResumeLayout(False)
-        Me.TabPage3.PerformLayout()
-        Me.TabPage4.ResumeLayout(False)
-        Me.TabPage4.PerformLayout()
-        Me.TabPage5.ResumeLayout(False)
-        Me.TabPage5.PerformLayout()
+        Me.tabOnline.ResumeLayout(False)
+        Me.tabOnline.PerformLayout()
+        Me.tabWritables.ResumeLayout(False)
+        Me.tabWritables.PerformLayout()
+        Me.tabAttachments.ResumeLayout(False)
+        Me.tabAttachments.PerformLayout()
         Me.Assignments.ResumeLayout(False)
         Me.Assignments.PerformLayout()
         Me.ContextMenuStrip3.ResumeLayout(False)
-        Me.TabPage6.ResumeLayout(False)
-        Me.TabPage6.PerformLayout()
+        Me.tabApplications.ResumeLayout(False)
+        Me.tabApplications.PerformLayout()
         CType(Me.imginitialcertTA, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.imginitalcert, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.imginitialcert, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.imgdisconnected, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.imgconnected, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.imgbadcert, System.ComponentModel.ISupportInitialize).EndInit()

@@ -26,7 +26,7 @@ Partial Public Class Form1
     Friend WithEvents ViewAssignmentDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblnoav3assign As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
-    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents tabApplications As System.Windows.Forms.TabPage
     Friend WithEvents cmdGetApplications As System.Windows.Forms.Button
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents lstapps As System.Windows.Forms.ListView
@@ -47,7 +47,7 @@ Partial Public Class Form1
     Friend WithEvents lblonlinenotenant As System.Windows.Forms.Label
     Friend WithEvents lblwvnotenant As System.Windows.Forms.Label
     Friend WithEvents lblattachnotenant As System.Windows.Forms.Label
-    Friend WithEvents imginitalcert As System.Windows.Forms.PictureBox
+    Friend WithEvents imginitialcert As System.Windows.Forms.PictureBox
     Friend WithEvents imginitialcertTA As System.Windows.Forms.PictureBox
     Friend WithEvents imgbadcert As System.Windows.Forms.PictureBox
     Friend WithEvents imggoodcert As System.Windows.Forms.PictureBox

@@ -137,7 +137,7 @@ Public Class dlgavlogin
 
             ' The dialog stays open so the user can try again and accept the certificate.
             If Form1.bbadcert = True Then
-                Form1.imginitalcert.Visible = False
+                Form1.imginitialcert.Visible = False
                 Form1.imgbadcert.Visible = True
                 MsgBox("Cannot connect to server " + Form1.txtAVManager.Text + vbCrLf + "becuase of an invalid Certificate" + vbCrLf + "Either replace the certificate with a valid one " + vbCrLf + "or accept the current certificate", MsgBoxStyle.Critical, "Invalid Certificate")
                 Exit Sub
@@ -500,7 +500,7 @@ Public Class dlgavlogin
             If thecerthash = certificate.GetCertHashString() Then
                 uiform.BeginInvoke(New MethodInvoker(Sub()
                                                          uiform.imgbadcert.Visible = True
-                                                         uiform.imginitalcert.Visible = False
+                                                         uiform.imginitialcert.Visible = False
                                                      End Sub))
                 Return True
             End If
@@ -582,7 +582,7 @@ Public Class dlgavlogin
                 Return "Failed"
             ElseIf exception.Status = System.Net.WebExceptionStatus.TrustFailure Then
 
-                Form1.imginitalcert.Visible = False
+                Form1.imginitialcert.Visible = False
                 Form1.imgbadcert.Visible = True
                 ' dlgCert shows the certificate the callback kept during the failed handshake. OK
                 ' trusts scerthash. Any other result returns "BadCert", which connect_av turns
@@ -807,7 +807,7 @@ Public Class dlgavlogin
 
             If exception.Status = System.Net.WebExceptionStatus.TrustFailure Then
 
-                Form1.imginitalcert.Visible = False
+                Form1.imginitialcert.Visible = False
                 Form1.imgbadcert.Visible = True
                 fill_dlgcert()
                 dlgCert.ShowDialog()

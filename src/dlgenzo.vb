@@ -118,7 +118,7 @@ Public Class dlgenzo
 
             sr.Close()
             response1.Close()
-            Form1.imginitalcert.Visible = False
+            Form1.imginitialcert.Visible = False
             Form1.imggoodcert.Visible = True
             Return "Success"
 
@@ -242,7 +242,7 @@ Public Class dlgenzo
             For Each cert In Form1.atrustedcerts
                 If cert = certificate.GetCertHashString() Then
                     Form1.imgbadcert.Visible = True
-                    Form1.imginitalcert.Visible = False
+                    Form1.imginitialcert.Visible = False
                     Return True
                 End If
             Next

@@ -14,7 +14,7 @@ Public Class CvApiTests
     Public Sub J10_AttachmentsListTheStandInsAttachments()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage5)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAttachments)
                    Dim rows = UI.Rows(f.lstAttachments)
                    Assert.Equal(2, rows.Count)
                    Assert.StartsWith("AppStack|User|Office|EVTETO\PC01$|", rows(0))
@@ -27,7 +27,7 @@ Public Class CvApiTests
     Public Sub J7_ServerLogShownTailedSearchedAutoRefreshedAndDownloaded()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage1)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabLogs)
                    UI.Click(f.cmdrefreshlogs)
                    Assert.Contains("POST /cv_api/sessions 200", f.rtblog.Text)
                    Assert.Equal(f.rtblog.TextLength, f.rtblog.SelectionStart)
@@ -99,17 +99,17 @@ Public Class EmptyInventoryTests
                        Dim f = Stand_in.Connected()
                        UI.Click(f.cmdGetOnline)
                        Assert.True(f.lblnoonline.Visible)
-                       For Each page In {f.TabPage4, f.TabPage5, f.tabavtoolbox, f.Assignments, f.TabPage6}
+                       For Each page In {f.tabWritables, f.tabAttachments, f.tabAppStacks, f.Assignments, f.tabApplications}
                            UI.Answer(Sub() f.tabAV.SelectedTab = page)
                        Next
                        Assert.True(f.lblnoapps.Visible)
-                       f.tabAV.SelectedTab = f.TabPage5
+                       f.tabAV.SelectedTab = f.tabAttachments
                        Assert.True(f.lblnoattachments.Visible)
-                       f.tabAV.SelectedTab = f.tabavtoolbox
+                       f.tabAV.SelectedTab = f.tabAppStacks
                        Assert.True(f.lblnoas.Visible)
                        f.tabAV.SelectedTab = f.Assignments
                        Assert.True(f.lblnoassignments.Visible)
-                       f.tabAV.SelectedTab = f.TabPage4
+                       f.tabAV.SelectedTab = f.tabWritables
                        Assert.True(f.lblnowv.Visible)
                    Finally
                        Stand_in.Restart()

@@ -38,9 +38,9 @@ Public Class EnzoTests
                    Assert.StartsWith("Disconnect from ", f.cmdlogin.Text)
                    Assert.True(f.tabAV.Enabled)
 
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabWritables)
                    Assert.Equal(3, f.lstWritables.Items.Count)
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabavtoolbox)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
                    Assert.Equal(3, f.lstAS.Items.Count)
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.Assignments)
                    Assert.Equal({"Finance Desktop|Native|2|Yes|2|Windows 10 x64|101",

@@ -115,7 +115,7 @@ Public Class SignInRuleTests
     Public Sub J5_DisconnectClearsTheSessionAndTheLists()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabWritables)
                    Assert.NotEqual(0, f.lstWritables.Items.Count)
                    Dim disconnect = f.cmdlogin.Text
                    Dim seen = UI.Click(f.cmdlogin, UI.Press(DialogResult.Yes))
@@ -135,7 +135,7 @@ Public Class SignInRuleTests
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    Stand_in.Restart()
-                   Dim seen = UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4, UI.Press(DialogResult.OK), UI.Press(DialogResult.OK))
+                   Dim seen = UI.Answer(Sub() f.tabAV.SelectedTab = f.tabWritables, UI.Press(DialogResult.OK), UI.Press(DialogResult.OK))
                    Assert.NotEmpty(seen)
                    Assert.All(seen, Sub(m) Assert.Equal("Session expired. Please login again.", m))
                End Sub)

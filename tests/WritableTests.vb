@@ -2,7 +2,7 @@ Public Class WritableTests
     Private Shared Function Writables() As Form1
         Stand_in.Restart()
         Dim f = Stand_in.Connected()
-        UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage4)
+        UI.Answer(Sub() f.tabAV.SelectedTab = f.tabWritables)
         Return f
     End Function
 

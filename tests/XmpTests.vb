@@ -3,7 +3,7 @@ Public Class XmpTests
     Public Sub J8_StacksListedWithTheirAppsAndFileShareSync()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabavtoolbox)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
                    Assert.Equal({"Office|2|2026-11-20 09:15:00|Windows 10 x64|1|Office.vmdk",
                                  "Graphics|1|2026-11-25 14:40:00|Windows 10 x64|2|Graphics.vmdk",
                                  "Tools|2|2026-12-02 08:05:00|Windows Server 2016|3|Tools.vmdk"}, UI.Rows(f.lstAS))
@@ -28,7 +28,7 @@ Public Class XmpTests
         UI.Run(Sub()
                    Stand_in.Restart()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabavtoolbox)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
                    Assert.Equal({"There are no AppStacks selected to Delete"}, UI.Click(f.cmdDeleteAS, UI.Press(DialogResult.OK)))
 
                    UI.Check(f.lstAS, "Office", "Graphics")
@@ -76,7 +76,7 @@ Public Class XmpTests
     Public Sub J12_ApplicationsWithStackAndOperatingSystemNames()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.TabPage6)
+                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabApplications)
                    Assert.Equal({"Word|16.0|1|Office|Windows 10 x64", "Excel|16.0|1|Office|Windows 10 x64", "Paint Studio|4.2|0|Graphics|Windows 10 x64",
                                  "Log Viewer|1.5|0|Tools|Windows Server 2016", "Disk Probe|2.0|0|Tools|Windows Server 2016"}, UI.Rows(f.lstapps))
                End Sub)
