@@ -37,7 +37,7 @@ Partial Public Class Form1
         ' not called again while the matches are shown.
         chkrefresh.CheckState = CheckState.Unchecked
 
-        hl(rtblog, sInput, Color.Red)
+        highlight(rtblog, sInput, Color.Red)
     End Sub
 
     ''' <summary>
@@ -45,7 +45,7 @@ Partial Public Class Form1
     ''' String.IndexOf(String, Int32) compares by the current culture. An empty or cancelled search
     ''' returns without touching the box.
     ''' </summary>
-    Public Sub hl(ByVal T As RichTextBox, ByVal Word As String, ByVal color1 As Color)
+    Public Sub highlight(ByVal T As RichTextBox, ByVal Word As String, ByVal color1 As Color)
         Dim size As Integer = 0
         Dim textlog As String = T.Text
         Dim index As Integer = 0

@@ -157,7 +157,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Like the sign-in dialogs, accepts only a certificate whose hash is in atrustedcerts.
     ''' </summary>
-    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+    Public Function AcceptTrustedCertificate(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
         Return atrustedcerts.Contains(certification.GetCertHashString())
     End Function
 
@@ -224,7 +224,7 @@ Partial Public Class Form1
             request.Method = "GET"
             request.CookieContainer = cookies
             request.ServerCertificateValidationCallback =
-        New Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptAllCertifications)
+        New Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptTrustedCertificate)
             Dim response As WebResponse = request.GetResponse()
             Dim webstream As Stream = response.GetResponseStream()
             Dim responseReader As New StreamReader(webstream)

@@ -140,8 +140,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub clean_up()
 
-        dlgAVLogin.txtpw.Text = ""
-        dlgEnzo.txtpw.Text = ""
+        dlgavlogin.txtpw.Text = ""
+        dlgenzo.txtpw.Text = ""
         tabAV.Enabled = False
 
         bbadcert = False
@@ -172,7 +172,7 @@ Partial Public Class Form1
 
     Private Sub Button1_Click(sender As Object, e As EventArgs)
         Dim u As New Uri("https://cloud.horizon.vmware.com/dt-rest/v100/infrastructure/TenantDesktopManager/YOUR_DESKTOP_MANAGER_ID/agent/accessible/ips")
-        dlgAVLogin.getdataenzo(u, "application/json", "GET", "Writables")
+        dlgavlogin.getdataenzo(u, "application/json", "GET", "Writables")
 
     End Sub
 

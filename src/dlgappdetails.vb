@@ -21,7 +21,7 @@ Public Class dlgappdetails
 
     End Sub
 
-    Private Sub dlgBundles_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgappdetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 

@@ -25,7 +25,7 @@ Public Class dlgapps
 
     End Sub
 
-    Private Sub dlgBundles_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgapps_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 

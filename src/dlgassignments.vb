@@ -16,7 +16,7 @@ Public Class dlgassignments
 
     End Sub
 
-    Private Sub dlgBundles_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub dlgassignments_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 

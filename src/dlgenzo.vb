@@ -250,7 +250,7 @@ Public Class dlgenzo
         End If
 
     End Function
-    Private Sub dlgav_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgenzo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub txtusername_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtusername.TextChanged

@@ -23,9 +23,9 @@ Public Class SignInTests
                    Assert.True(f.imgconnected.Visible)
                    ' The later calls accept only a trusted certificate too.
                    Dim stub = Stand_in.StubCert()
-                   Assert.True(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
+                   Assert.True(f.AcceptTrustedCertificate(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
                    f.atrustedcerts.Clear()
-                   Assert.False(f.AcceptAllCertifications(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
+                   Assert.False(f.AcceptTrustedCertificate(Nothing, stub, Nothing, Net.Security.SslPolicyErrors.None))
                    ' A later start trusts the saved hash without asking; quotes and backslashes in a
                    ' password reach the server as typed.
                    f = UI.MainForm(restart:=True)
