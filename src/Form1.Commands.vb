@@ -46,7 +46,6 @@ Partial Public Class Form1
     ''' returns without touching the box.
     ''' </summary>
     Public Sub highlight(ByVal T As RichTextBox, ByVal Word As String, ByVal color1 As Color)
-        Dim size As Integer = 0
         Dim textlog As String = T.Text
         Dim index As Integer = 0
         Dim endOfText As Boolean = False
@@ -66,8 +65,7 @@ Partial Public Class Form1
                 index = n + 1
             End If
         Loop
-        ' size is never changed, so the caret always ends at the start with nothing selected.
-        T.[Select](size, 0)
+        T.[Select](0, 0)
     End Sub
 
 
@@ -275,17 +273,17 @@ skipme:
 
 
     Private Sub ShowInstalledApplicationsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowInstalledApplicationsToolStripMenuItem.Click
-        Dim lDelete As ListViewItem
+        Dim lAS As ListViewItem
         ' With nothing selected the loop below runs zero times and no dialog opens.
         If lstAS.SelectedItems.Count > 1 Then
             MsgBox("You can't view installed applications for more than one AppStack at a time", vbOKOnly, "Too many AppStacks Selected")
             Exit Sub
         Else
-            For Each lDelete In lstAS.SelectedItems
+            For Each lAS In lstAS.SelectedItems
                 ' Column 4 holds the package id, as in cmdDeleteAS_Click.
-                Dim Uri As System.Uri = New System.Uri(txtAVManager.Text + "/xmp/workspace/application_packages/" + lDelete.SubItems(4).Text)
+                Dim Uri As System.Uri = New System.Uri(txtAVManager.Text + "/xmp/workspace/application_packages/" + lAS.SubItems(4).Text)
                 getdata(Uri, "application/json", "GET", "One_App")
-                dlgapps.Text = "Applications Installed in " + lDelete.Text + " AppStack"
+                dlgapps.Text = "Applications Installed in " + lAS.Text + " AppStack"
                 dlgapps.ShowDialog()
             Next
         End If

@@ -234,8 +234,8 @@ Partial Public Class Form1
                     Next
                 Case "One_App"
                     dlgapps.lstApps.Items.Clear()
-                    Dim zxparts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
-                    Dim sdata As String = zxparts(1)
+                    Dim parts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
+                    Dim sdata As String = parts(1)
                     Dim parts2 As Array = Strings.Split(sdata, Chr(34) & "took" & Chr(34))
                     sdata = parts2(0)
                     ' This replaces the last three characters before "took" with "}}". For a data
@@ -263,8 +263,8 @@ Partial Public Class Form1
                     Next
                 Case "Get_Share"
                     dlgassignments.lstApps.Items.Clear()
-                    Dim zxparts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
-                    Dim sdata As String = zxparts(1)
+                    Dim parts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
+                    Dim sdata As String = parts(1)
                     Dim parts2 As Array = Strings.Split(sdata, Chr(34) & "took" & Chr(34))
                     sdata = parts2(0)
                     sdata = sdata.Remove(sdata.Length - 3)
@@ -298,8 +298,8 @@ Partial Public Class Form1
                 Case "Get_Assignments"
                     LstAssignments.Items.Clear()
                     htservices.Clear()
-                    Dim zxparts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
-                    Dim sdata As String = zxparts(1)
+                    Dim parts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
+                    Dim sdata As String = parts(1)
                     Dim parts2 As Array = Strings.Split(sdata, Chr(34) & "took" & Chr(34))
                     sdata = parts2(0)
                     ' Removing the last character drops the comma before "took": [{...}], becomes
@@ -340,8 +340,8 @@ Partial Public Class Form1
                 Case "Get_One_Assignment"
                     dlgassignments.lstApps.Items.Clear()
                     dlgassignments.lstusers.Items.Clear()
-                    Dim zxparts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
-                    Dim sdata As String = zxparts(1)
+                    Dim parts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":")
+                    Dim sdata As String = parts(1)
                     Dim parts2 As Array = Strings.Split(sdata, Chr(34) & "took" & Chr(34))
                     sdata = parts2(0)
                     ' The last four characters become "]}}]" and a "[" is put in front. An X
@@ -396,8 +396,8 @@ Partial Public Class Form1
                         lblnoas.Visible = True
                         Exit Sub
                     End If
-                    Dim zxparts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":[")
-                    Dim sdata As String = zxparts(1)
+                    Dim parts As Array = Strings.Split(responseData, Chr(34) & "data" & Chr(34) & ":[")
+                    Dim sdata As String = parts(1)
                     Dim parts2 As Array = Strings.Split(sdata, "," & Chr(34) & "took" & Chr(34))
                     sdata = parts2(0)
                     ' The ,"took" split already removed the comma, so removing three characters
@@ -422,9 +422,9 @@ Partial Public Class Form1
                             Dim acount As Integer = listas(t).application_count
                             nitem.SubItems.Add(acount)
                             nitem.SubItems.Add(listas(t).appstack_modified)
-                            Dim siconid As String = listas(t).id
+                            Dim sstackid As String = listas(t).id
                             nitem.SubItems.Add(listas(t).operating_system.name)
-                            nitem.SubItems.Add(siconid)
+                            nitem.SubItems.Add(sstackid)
                             Dim spath As String = listas(t).path
                             ' The path must have at least four "/" separators. sparts(4) is the
                             ' fifth segment, so "a/b/c/d/e" gives "e".
@@ -435,12 +435,12 @@ Partial Public Class Form1
                             ' htapps maps a stack id to its application ids joined with "|", for
                             ' example "12|15".
                             Do Until t2 = acount
-                                If htapps.ContainsKey(siconid) Then
-                                    Dim listicons As String = htapps.Item(siconid)
-                                    listicons = listicons & "|" & listas(t).applications(t2).id
-                                    htapps.Item(siconid) = listicons
+                                If htapps.ContainsKey(sstackid) Then
+                                    Dim sappids As String = htapps.Item(sstackid)
+                                    sappids = sappids & "|" & listas(t).applications(t2).id
+                                    htapps.Item(sstackid) = sappids
                                 Else
-                                    htapps.Add(siconid, listas(t).applications(t2).id)
+                                    htapps.Add(sstackid, listas(t).applications(t2).id)
                                 End If
                                 t2 = t2 + 1
 

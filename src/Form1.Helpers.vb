@@ -235,11 +235,11 @@ Partial Public Class Form1
             Dim jss As New JavaScriptSerializer
 
             Dim versions As List(Of AppVolumes.Version)
-            Dim badJSON As String = responseData
-            badJSON = "[" + badJSON + "]"
+            Dim sjsonlist As String = responseData
+            sjsonlist = "[" + sjsonlist + "]"
 
             versions = CType(jss.Deserialize(
-    badJSON, GetType(List(Of AppVolumes.Version))),
+    sjsonlist, GetType(List(Of AppVolumes.Version))),
     List(Of AppVolumes.Version))
             For i = 0 To versions.Count - 1
                 statusstrip.Text = "App Volumes Version: " + versions(0).version.ToString

@@ -17,9 +17,6 @@ Partial Public Class Form1
             getdata(u, "application/json", "GET", "get_as")
         End If
 
-        Dim burl, b As String
-
-        b = ""
         u = New Uri(txtAVManager.Text & "/xmp/workspace/applications")
         getdata(u, "application/json", "GET", "Applications")
 
@@ -38,33 +35,33 @@ Partial Public Class Form1
         If lstWritables.CheckedItems.Count > 1 Then
             MsgBox("You can only expand one Writable Volume at a time", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Multiple Writable Volumes Selected")
         Else
-            For Each OS As ListViewItem In lstWritables.CheckedItems
+            For Each lwv As ListViewItem In lstWritables.CheckedItems
                 Dim YN As MsgBoxResult
-                YN = MsgBox("Are you sure you want to expand the following Writable Volume?" & vbCrLf & vbCrLf & "*-" & OS.Text, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Expand Writable Volume?")
+                YN = MsgBox("Are you sure you want to expand the following Writable Volume?" & vbCrLf & vbCrLf & "*-" & lwv.Text, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Expand Writable Volume?")
                 If YN = MsgBoxResult.Yes Then
                     'Ok expand that thing.
-                    If OS.SubItems.Item(3).Text = "0" Then
+                    If lwv.SubItems.Item(3).Text = "0" Then
                         MsgBox("This Writable Volume has never been mounted and can't be expanded.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Writable Never Used")
                         Exit Sub
                     End If
-                    Dim sSize, nsize, b, u, vmdk As String
+                    Dim sSize, svolumeid, u As String
                     Dim address As Uri
-                    sSize = InputBox("Enter the new size for " & OS.Text & vbCrLf & "Current Size is: " & OS.SubItems.Item(3).Text & " MB" & vbCrLf & vbCrLf & "Enter new size in MB", "Expand Writable Volume")
+                    sSize = InputBox("Enter the new size for " & lwv.Text & vbCrLf & "Current Size is: " & lwv.SubItems.Item(3).Text & " MB" & vbCrLf & vbCrLf & "Enter new size in MB", "Expand Writable Volume")
                     ' Val reads only the leading number, so blank input, Cancel or text gives 0
                     ' and is rejected here. For example, with a current size of 10240, "20480"
                     ' passes and "10240" and "abc" are rejected.
-                    If Val(sSize) <= Val(OS.SubItems.Item(3).Text) Then
+                    If Val(sSize) <= Val(lwv.SubItems.Item(3).Text) Then
                         MsgBox("You must enter a size that is larger than the current size.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Too Small")
                         Exit Sub
                     End If
 
                     ' Column 9 holds the volume id. It goes into the URL-encoded volumes[]
                     ' parameter, and the size as the number that Val read.
-                    b = OS.SubItems.Item(9).Text
+                    svolumeid = lwv.SubItems.Item(9).Text
                     ' In Enzo mode the request goes to the primary IP on port 3443 as a POST, and
                     ' the handler ends after the first checked item.
                     If benzo Then
-                        u = "https://" & txtprimaryip.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
+                        u = "https://" & txtprimaryip.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & svolumeid
                         address = New Uri(u)
                         getdata(address, "application/json", "POST", "Expand_WV")
                         Exit Sub
@@ -73,10 +70,10 @@ Partial Public Class Form1
                         ' That text must therefore be scheme and host only, with no trailing path
                         ' or slash.
                         If smajorversion = "3" Then
-                            u = txtAVManager.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
+                            u = txtAVManager.Text & ":3443/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & svolumeid
                             address = New Uri(u)
                         Else
-                            u = txtAVManager.Text & "/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & b
+                            u = txtAVManager.Text & "/cv_api/writables/grow?bg=0&size_mb=" & Val(sSize) & "&volumes%5B%5D=" & svolumeid
                             address = New Uri(u)
                         End If
                         getdata(address, "application/json", "GET", "Expand_WV")
@@ -268,7 +265,6 @@ Partial Public Class Form1
             Exit Sub
         End If
         lstapps.Items.Clear()
-        Dim burl As String
         Dim u As Uri
 
         If htoslist.Count = 0 Then
@@ -283,7 +279,6 @@ Partial Public Class Form1
         End If
 
 
-        burl = ""
         u = New Uri(txtAVManager.Text & "/xmp/workspace/applications")
         getdata(u, "application/json", "GET", "Applications")
     End Sub

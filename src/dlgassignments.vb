@@ -27,8 +27,8 @@ Public Class dlgassignments
     Private Sub cmdGetAS_Click(sender As Object, e As EventArgs)
         ' The file share id comes from the hidden label lblfileshareid; if it is empty the path
         ' becomes file_shares//import.
-        Dim strUri As New Uri(Form1.txtAVManager.Text + "/xmp/file_share/file_shares/" + lblfileshareid.Text + "/import")
-        Form1.getdata(strUri, "application/json", "POST", "file_share_sync")
+        Dim aUri As New Uri(Form1.txtAVManager.Text + "/xmp/file_share/file_shares/" + lblfileshareid.Text + "/import")
+        Form1.getdata(aUri, "application/json", "POST", "file_share_sync")
 
 
     End Sub

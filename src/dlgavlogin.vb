@@ -260,12 +260,12 @@ Public Class dlgavlogin
         bytes = System.Text.Encoding.UTF8.GetBytes(sjson)
 
 
-        Dim theuri1 As Uri
+        Dim requri As Uri
 
-        theuri1 = New Uri(Form1.txtAVManager.Text + "/cv_api/sessions")
+        requri = New Uri(Form1.txtAVManager.Text + "/cv_api/sessions")
         If Form1.ssession = "" Then
             Dim returnstring As String
-            returnstring = SendRequestAV_210(theuri1, bytes, "application/json", "POST")
+            returnstring = SendRequestAV_210(requri, bytes, "application/json", "POST")
             If returnstring = "Success" Then
                 Form1.imgconnected.Visible = True
                 Form1.imgdisconnected.Visible = False
@@ -526,12 +526,6 @@ Public Class dlgavlogin
         Dim response As HttpWebResponse
         Dim result As String = ""
 
-        Dim aresultmess As Array, shostname As String
-        shostname = uri.ToString
-
-        aresultmess = Split(shostname, "/cv_api")
-        shostname = aresultmess(0)
-
         Try
 
             Dim requestWriter As Stream
@@ -763,12 +757,6 @@ Public Class dlgavlogin
         Dim response As HttpWebResponse
         Dim result As String = ""
 
-        Dim aresultmess As Array, shostname As String
-        shostname = uri.ToString
-
-        aresultmess = Split(shostname, "/cv_api")
-        shostname = aresultmess(0)
-
         Try
 
             Dim requestWriter As Stream
@@ -931,8 +919,8 @@ Public Class dlgavlogin
         Dim serializer As New JavaScriptSerializer()
         ' The single reply object is wrapped so it deserializes as a one-element list. With
         ' several rows, the last float wins for both senzoprimaryip and txtprimaryip.
-        Dim myjsonstring1 = "[" + myjsonstring + "]"
-        Dim data As List(Of EnzoIPs) = serializer.Deserialize(myjsonstring1, GetType(List(Of EnzoIPs)))
+        Dim sjsonlist = "[" + myjsonstring + "]"
+        Dim data As List(Of EnzoIPs) = serializer.Deserialize(sjsonlist, GetType(List(Of EnzoIPs)))
 
         Dim irow As Integer
 
@@ -997,8 +985,8 @@ Public Class dlgavlogin
         Dim result As String = ""
         Dim serializer As New JavaScriptSerializer()
         Dim myjsonstring As String
-        Dim myjsonstring2, myjsonstring3 As String
-        Dim astring As Array
+        Dim scsrf, sjsonlist As String
+        Dim acsrfparts As Array
 
 
         ' initial login is to hydra just using user/password which generates an XMP CSRF value
@@ -1053,8 +1041,6 @@ Public Class dlgavlogin
             Dim dataStream As Stream = req.GetResponse().GetResponseStream()
             Dim myCookieEnum As IEnumerator = response.Cookies.GetEnumerator
 
-            Dim sereq As Integer = 0
-
             Dim myCookie1 As Cookie
 
             ' this is the Authorization header in the response which is the XMP Session
@@ -1075,31 +1061,31 @@ Public Class dlgavlogin
 
             Dim reader As New StreamReader(dataStream)
             myjsonstring = reader.ReadToEnd()
-            Dim asessionid As String = ""
+            Dim scustomerid As String = ""
             ' The reply is a single object, so wrapping it in brackets lets JavaScriptSerializer
             ' read it as a one-element List(Of Enzo_Data).
-            myjsonstring3 = "[" + myjsonstring + "]"
+            sjsonlist = "[" + myjsonstring + "]"
             ' The CSRF token is cut out of the raw reply text. For
             ' {"customer_id":"c1","x-xmp-csrf":"abc"} the part after the key is "abc"} and
             ' dropping the first character and the last two leaves abc. This holds only while the
-            ' key is the last member of the object. A reply without the key makes astring(1)
+            ' key is the last member of the object. A reply without the key makes acsrfparts(1)
             ' throw, and the general Catch reports it as failed.
-            astring = Split(myjsonstring, "x-xmp-csrf" + Chr(34) + ":")
-            myjsonstring2 = astring(1)
-            myjsonstring2 = myjsonstring2.Remove(0, 1)
-            myjsonstring2 = myjsonstring2.Remove(myjsonstring2.Length - 2)
-            Form1.sxmpcsrf = myjsonstring2
-            Dim data As List(Of Enzo_Data) = serializer.Deserialize(myjsonstring3, GetType(List(Of Enzo_Data)))
+            acsrfparts = Split(myjsonstring, "x-xmp-csrf" + Chr(34) + ":")
+            scsrf = acsrfparts(1)
+            scsrf = scsrf.Remove(0, 1)
+            scsrf = scsrf.Remove(scsrf.Length - 2)
+            Form1.sxmpcsrf = scsrf
+            Dim data As List(Of Enzo_Data) = serializer.Deserialize(sjsonlist, GetType(List(Of Enzo_Data)))
 
             Dim irow As Integer
 
 
-            ' With one element asessionid is set once. With several, the last customer_id wins.
+            ' With one element scustomerid is set once. With several, the last customer_id wins.
             For irow = 0 To data.Count - 1
-                asessionid = data(irow).customer_id
+                scustomerid = data(irow).customer_id
 
             Next irow
-            Form1.statusstrip.Text = "Logged into Enzo as Customer ID: " + asessionid
+            Form1.statusstrip.Text = "Logged into Enzo as Customer ID: " + scustomerid
 
             reader.Close()
             response.Close()

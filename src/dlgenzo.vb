@@ -97,11 +97,11 @@ Public Class dlgenzo
             Dim requestStream As Stream = request.GetRequestStream()
             requestStream.Write(jsonDataBytes, 0, jsonDataBytes.Length)
             requestStream.Close()
-            Dim response1 As HttpWebResponse = CType(request.GetResponse, System.Net.HttpWebResponse)
+            Dim response As HttpWebResponse = CType(request.GetResponse, System.Net.HttpWebResponse)
             stream = request.GetResponse().GetResponseStream()
             Dim ck As Cookie
             ' When several cookies come back, shydraloc keeps only the value of the last one.
-            For Each ck In response1.Cookies
+            For Each ck In response.Cookies
                 Form1.shydraloc = ck.Value
             Next
 
@@ -117,7 +117,7 @@ Public Class dlgenzo
             Next
 
             sr.Close()
-            response1.Close()
+            response.Close()
             Form1.imginitialcert.Visible = False
             Form1.imggoodcert.Visible = True
             Return "Success"
@@ -185,10 +185,10 @@ Public Class dlgenzo
             requestStream.Write(jsonDataBytes, 0, jsonDataBytes.Length)
             requestStream.Close()
 
-            Dim response1 As HttpWebResponse = CType(request.GetResponse, System.Net.HttpWebResponse)
+            Dim response As HttpWebResponse = CType(request.GetResponse, System.Net.HttpWebResponse)
             stream = request.GetResponse().GetResponseStream()
             Dim ck As Cookie
-            For Each ck In response1.Cookies
+            For Each ck In response.Cookies
 
             Next
             loginstream = New StreamReader(stream)
@@ -196,7 +196,7 @@ Public Class dlgenzo
             ' soauth holds the raw response body as received.
             Form1.soauth = responseData
             loginstream.Close()
-            response1.Close()
+            response.Close()
             Return "Success"
         Catch ex As WebException
             ' The status is found by searching the exception message text, not the response status
@@ -210,10 +210,10 @@ Public Class dlgenzo
                 ' This takes the text after the first colon and drops its last character. For
                 ' example, {"message":"Bad"} yields "Bad" with its quotes kept. A body with no
                 ' colon, or nothing after it, shows the exception's own message.
-                Dim response As Array = Split(content, ":")
+                Dim parts As Array = Split(content, ":")
                 Dim message As String = ex.Message
-                If UBound(response) > 0 AndAlso Len(response(1)) > 0 Then
-                    message = response(1)
+                If UBound(parts) > 0 AndAlso Len(parts(1)) > 0 Then
+                    message = parts(1)
                     message = message.Remove(message.Length - 1)
                 End If
                 MsgBox("Error Logging into App Volumes Manager: " & vbNewLine & message, MsgBoxStyle.Exclamation, "Error")
