@@ -565,7 +565,7 @@ Public Class dlgavlogin
 
         Catch exception As WebException
 
-            If exception.Status = 2 Then
+            If exception.Status = System.Net.WebExceptionStatus.ConnectFailure Then
                 Return "Failed"
             ElseIf InStr(exception.Message, "404") > 0 Then
                 MsgBox(exception.Message, MsgBoxStyle.Exclamation, "Error")
@@ -649,7 +649,7 @@ Public Class dlgavlogin
 
                         ' A WebException not matched here leaves the inner Try. The message shown
                         ' at the end is then the first exception's, not this one's.
-                        If exception1.Status = 2 Then
+                        If exception1.Status = System.Net.WebExceptionStatus.ConnectFailure Then
                             Return "Failed"
                         ElseIf InStr(exception1.Message, "404") > 0 Then
                             MsgBox(exception1.Message, MsgBoxStyle.Exclamation, "Error")
