@@ -30,7 +30,7 @@ Partial Class dlgCert
         Me.lblIssuedto = New System.Windows.Forms.Label()
         Me.lblsn = New System.Windows.Forms.Label()
         Me.lblvalidfrom = New System.Windows.Forms.Label()
-        Me.lbl256fp = New System.Windows.Forms.Label()
+        Me.lblthumbprint = New System.Windows.Forms.Label()
         Me.lblCertError = New System.Windows.Forms.Label()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
@@ -109,13 +109,13 @@ Partial Class dlgCert
         Me.lblvalidfrom.TabIndex = 6
         Me.lblvalidfrom.Text = "Valid from"
         '
-        'lbl256fp
+        'lblthumbprint
         '
-        Me.lbl256fp.AutoSize = True
-        Me.lbl256fp.Location = New System.Drawing.Point(16, 136)
-        Me.lbl256fp.Name = "lbl256fp"
-        Me.lbl256fp.TabIndex = 7
-        Me.lbl256fp.Text = "Thumbprint:"
+        Me.lblthumbprint.AutoSize = True
+        Me.lblthumbprint.Location = New System.Drawing.Point(16, 136)
+        Me.lblthumbprint.Name = "lblthumbprint"
+        Me.lblthumbprint.TabIndex = 7
+        Me.lblthumbprint.Text = "Thumbprint:"
         '
         'lblCertError
         '
@@ -137,7 +137,7 @@ Partial Class dlgCert
         Me.Controls.Add(Me.lblIssuedto)
         Me.Controls.Add(Me.lblsn)
         Me.Controls.Add(Me.lblvalidfrom)
-        Me.Controls.Add(Me.lbl256fp)
+        Me.Controls.Add(Me.lblthumbprint)
         Me.Controls.Add(Me.lblCertError)
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -162,7 +162,7 @@ Partial Class dlgCert
     Friend WithEvents lblIssuedto As System.Windows.Forms.Label
     Friend WithEvents lblsn As System.Windows.Forms.Label
     Friend WithEvents lblvalidfrom As System.Windows.Forms.Label
-    Friend WithEvents lbl256fp As System.Windows.Forms.Label
+    Friend WithEvents lblthumbprint As System.Windows.Forms.Label
     Friend WithEvents lblCertError As System.Windows.Forms.Label
 
 End Class

@@ -515,7 +515,7 @@ Public Class dlgavlogin
         dlgCert.lblIssuedto.Text = "Issued To: " + scert.Subject
         dlgCert.lblsn.Text = "Serial Number: " + scert.GetSerialNumberString
         dlgCert.lblvalidfrom.Text = "Valid from " + scert.GetEffectiveDateString + " to " + scert.GetExpirationDateString
-        dlgCert.lbl256fp.Text = "Thumbprint: " + scert.Thumbprint
+        dlgCert.lblthumbprint.Text = "Thumbprint: " + scert.Thumbprint
         dlgCert.lblCertError.Text = "Certificate Errors: " + scerterrors.ToString
     End Sub
     ''' <summary>

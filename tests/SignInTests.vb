@@ -14,7 +14,7 @@ Public Class SignInTests
                                                                 End Sub)
                    Assert.Equal({login, "Certificate"}, seen)
                    Assert.Contains("Toolbox Stand-in CA", cert.lblIssuedBy.Text)
-                   Assert.Equal("Thumbprint: " & Stand_in.StubCertHash(), cert.lbl256fp.Text)
+                   Assert.Equal("Thumbprint: " & Stand_in.StubCertHash(), cert.lblthumbprint.Text)
                    Assert.StartsWith("Disconnect from ", f.cmdlogin.Text)
                    Assert.True(f.tabAV.Enabled)
                    Assert.Equal("3", f.smajorversion)
