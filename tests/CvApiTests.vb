@@ -1,6 +1,6 @@
 Public Class CvApiTests
     <Fact>
-    Public Sub J6_OnlineEntitiesListTheStandInsEntities()
+    Public Sub OnlineEntitiesListTheStandInsEntities()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Click(f.cmdGetOnline)
@@ -11,7 +11,7 @@ Public Class CvApiTests
     End Sub
 
     <Fact>
-    Public Sub J10_AttachmentsListTheStandInsAttachments()
+    Public Sub AttachmentsListTheStandInsAttachments()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAttachments)
@@ -24,7 +24,7 @@ Public Class CvApiTests
     End Sub
 
     <Fact>
-    Public Sub J7_ServerLogShownTailedSearchedAutoRefreshedAndDownloaded()
+    Public Sub ServerLogShownTailedSearchedAutoRefreshedAndDownloaded()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.tabLogs)
@@ -72,7 +72,7 @@ Public Class CvApiTests
     End Sub
 
     <Fact>
-    Public Sub J14_AboutShowsTheVersionAndExitAsks()
+    Public Sub AboutShowsTheVersionAndExitAsks()
         UI.Run(Sub()
                    Dim f = UI.MainForm()
                    Dim seen = UI.Answer(Sub() f.AboutToolStripMenuItem.PerformClick(), UI.Press(DialogResult.OK))

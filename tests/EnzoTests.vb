@@ -20,7 +20,7 @@ Public Class EnzoTests
     End Function
 
     <Fact>
-    Public Sub J13_CloudSignInReachesTheTenantThroughItsFloatingIP()
+    Public Sub CloudSignInReachesTheTenantThroughItsFloatingIP()
         UI.Run(Sub()
                    Stand_in.Restart()
                    Dim f = EnzoMode()
@@ -50,7 +50,7 @@ Public Class EnzoTests
     End Sub
 
     <Fact>
-    Public Sub J13_WrongCloudPasswordShowsTheErrorAndTheDialogStays()
+    Public Sub WrongCloudPasswordShowsTheErrorAndTheDialogStays()
         UI.Run(Sub()
                    Dim f = EnzoMode()
                    Dim stays As Boolean

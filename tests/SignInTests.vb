@@ -2,7 +2,7 @@ Imports AppVolumes_Toolbox.My
 
 Public Class SignInTests
     <Fact>
-    Public Sub J2_J4_SignInToVersion3AcceptingTheCertificate()
+    Public Sub SignInToVersion3AcceptingTheCertificate()
         UI.Run(Sub()
                    UI.ClearSettings()
                    Dim f = UI.MainForm()
@@ -42,7 +42,7 @@ End Class
 
 Public Class SignInRuleTests
     <Fact>
-    Public Sub J2_RefusesAddressWithoutHttpOrWithPort()
+    Public Sub RefusesAddressWithoutHttpOrWithPort()
         UI.Run(Sub()
                    Dim f = UI.MainForm()
                    f.txtAVManager.Text = "localhost"
@@ -54,7 +54,7 @@ Public Class SignInRuleTests
     End Sub
 
     <Fact>
-    Public Sub J2_WrongPasswordShowsTheErrorAndTheDialogStays()
+    Public Sub WrongPasswordShowsTheErrorAndTheDialogStays()
         UI.Run(Sub()
                    Dim f = UI.MainForm()
                    f.atrustedcerts.Add(Stand_in.StubCertHash())
@@ -74,7 +74,7 @@ Public Class SignInRuleTests
     End Sub
 
     <Fact>
-    Public Sub J4_CancelledCertificateShowsInvalidCertificateAndTheDialogStays()
+    Public Sub CancelledCertificateShowsInvalidCertificateAndTheDialogStays()
         UI.Run(Sub()
                    UI.ClearSettings()
                    Dim f = UI.MainForm()
@@ -93,7 +93,7 @@ Public Class SignInRuleTests
     End Sub
 
     <Fact>
-    Public Sub J3_Version2FallsBackToThePlainAddressAndDisablesVersion3Tabs()
+    Public Sub Version2FallsBackToThePlainAddressAndDisablesVersion3Tabs()
         UI.Run(Sub()
                    Stand_in.Restart("2.12.0-5678")
                    Try
@@ -112,7 +112,7 @@ Public Class SignInRuleTests
     End Sub
 
     <Fact>
-    Public Sub J5_DisconnectClearsTheSessionAndTheLists()
+    Public Sub DisconnectClearsTheSessionAndTheLists()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.tabWritables)
@@ -131,7 +131,7 @@ Public Class SignInRuleTests
     End Sub
 
     <Fact>
-    Public Sub J15_ExpiredSessionAsksToLoginAgain()
+    Public Sub ExpiredSessionAsksToLoginAgain()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    Stand_in.Restart()

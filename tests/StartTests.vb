@@ -2,7 +2,7 @@ Imports AppVolumes_Toolbox.My
 
 Public Class StartTests
     <Fact>
-    Public Sub J1_OpensWithTabsDisabledAndRestoresSavedSettings()
+    Public Sub OpensWithTabsDisabledAndRestoresSavedSettings()
         UI.Run(Sub()
                    UI.ClearSettings()
                    Dim f = UI.MainForm()

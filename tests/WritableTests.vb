@@ -7,7 +7,7 @@ Public Class WritableTests
     End Function
 
     <Fact>
-    Public Sub J9_ListDeleteExpandDisableAndEnable()
+    Public Sub ListDeleteExpandDisableAndEnable()
         UI.Run(Sub()
                    Dim f = Writables()
                    Assert.Equal({"jdoe!20!wv|User|2048|10240|80|enabled|Attached|ds1|2026-12-14 08:30:00|wv-1",
@@ -35,7 +35,7 @@ Public Class WritableTests
     End Sub
 
     <Fact>
-    Public Sub J9_RefusesSeveralAttachedNeverMountedSmallerAndNothingSelected()
+    Public Sub RefusesSeveralAttachedNeverMountedSmallerAndNothingSelected()
         UI.Run(Sub()
                    Dim f = Writables()
                    UI.Check(f.lstWritables, "asmith!20!wv", "newhire!20!wv")

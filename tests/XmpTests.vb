@@ -1,6 +1,6 @@
 Public Class XmpTests
     <Fact>
-    Public Sub J8_StacksListedWithTheirAppsAndFileShareSync()
+    Public Sub StacksListedWithTheirAppsAndFileShareSync()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
@@ -24,28 +24,33 @@ Public Class XmpTests
     End Sub
 
     <Fact>
-    Public Sub J8_DeleteRefusesAssignedStacksAndDeletesTheOthersWithTheirFiles()
-        UI.Run(Sub()
-                   Stand_in.Restart()
-                   Dim f = Stand_in.Connected()
-                   UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
-                   Assert.Equal({"There are no AppStacks selected to Delete"}, UI.Click(f.cmdDeleteAS, UI.Press(DialogResult.OK)))
+    Public Sub DeleteRefusesAssignedStacksAndDeletesTheOthersWithTheirFiles()
+        ' The stand-in is restarted afterwards too, so the other tests find the deleted stack again.
+        Try
+            UI.Run(Sub()
+                       Stand_in.Restart()
+                       Dim f = Stand_in.Connected()
+                       UI.Answer(Sub() f.tabAV.SelectedTab = f.tabAppStacks)
+                       Assert.Equal({"There are no AppStacks selected to Delete"}, UI.Click(f.cmdDeleteAS, UI.Press(DialogResult.OK)))
 
-                   UI.Check(f.lstAS, "Office", "Graphics")
-                   f.ChkdeleteVMDK.Checked = True
-                   Assert.True(IO.File.Exists("/tmp/avtoolbox-share/Graphics.vhd"))
-                   Dim seen = UI.Click(f.cmdDeleteAS, UI.Press(DialogResult.Yes), UI.Press(DialogResult.OK), UI.Press(DialogResult.OK))
-                   Assert.Equal("The AppStack Office cannot be deleted." & vbCrLf & "The following Applications have User Assignments:" & vbCrLf & vbCrLf & "*Word" & vbCrLf & "*Excel" & vbCrLf, seen(1))
-                   Assert.Contains("Graphics.vmdk was deleted" & vbCrLf & "Graphics.vhd was deleted" & vbCrLf & "Graphics.json was deleted", seen(2))
-                   Assert.Contains("AppStack: ""Graphics"" Status:  was deleted", seen(2))
-                   Assert.Equal({"Office", "Tools"}, f.lstAS.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
-                   Assert.False(IO.File.Exists("/tmp/avtoolbox-share/Graphics.vmdk") Or IO.File.Exists("/tmp/avtoolbox-share/Graphics.vhd") Or IO.File.Exists("/tmp/avtoolbox-share/Graphics.json"))
-                   Assert.True(IO.File.Exists("/tmp/avtoolbox-share/Office.vmdk"))
-               End Sub)
+                       UI.Check(f.lstAS, "Office", "Graphics")
+                       f.ChkdeleteVMDK.Checked = True
+                       Assert.True(IO.File.Exists("/tmp/avtoolbox-share/Graphics.vhd"))
+                       Dim seen = UI.Click(f.cmdDeleteAS, UI.Press(DialogResult.Yes), UI.Press(DialogResult.OK), UI.Press(DialogResult.OK))
+                       Assert.Equal("The AppStack Office cannot be deleted." & vbCrLf & "The following Applications have User Assignments:" & vbCrLf & vbCrLf & "*Word" & vbCrLf & "*Excel" & vbCrLf, seen(1))
+                       Assert.Contains("Graphics.vmdk was deleted" & vbCrLf & "Graphics.vhd was deleted" & vbCrLf & "Graphics.json was deleted", seen(2))
+                       Assert.Contains("AppStack: ""Graphics"" Status:  was deleted", seen(2))
+                       Assert.Equal({"Office", "Tools"}, f.lstAS.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                       Assert.False(IO.File.Exists("/tmp/avtoolbox-share/Graphics.vmdk") Or IO.File.Exists("/tmp/avtoolbox-share/Graphics.vhd") Or IO.File.Exists("/tmp/avtoolbox-share/Graphics.json"))
+                       Assert.True(IO.File.Exists("/tmp/avtoolbox-share/Office.vmdk"))
+                   End Sub)
+        Finally
+            Stand_in.Restart()
+        End Try
     End Sub
 
     <Fact>
-    Public Sub J11_AssignmentsListedWithDetailsOfNativeOnes()
+    Public Sub AssignmentsListedWithDetailsOfNativeOnes()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.Assignments)
@@ -73,7 +78,7 @@ Public Class XmpTests
     End Sub
 
     <Fact>
-    Public Sub J12_ApplicationsWithStackAndOperatingSystemNames()
+    Public Sub ApplicationsWithStackAndOperatingSystemNames()
         UI.Run(Sub()
                    Dim f = Stand_in.Connected()
                    UI.Answer(Sub() f.tabAV.SelectedTab = f.tabApplications)
