@@ -85,8 +85,7 @@ Partial Public Class Form1
         ' because the Windows firewall blocks all data packets targeted
         ' to TCP port 139.
         Dim _Result As Boolean = False
-        Dim _HostAddress As System.Net.IPAddress = System.Net.Dns.GetHostAddresses(PCName)(0)
-        Dim _IPAddress As System.Net.IPAddress = System.Net.IPAddress.Parse(_HostAddress.ToString)
+        Dim _IPAddress As System.Net.IPAddress = System.Net.Dns.GetHostAddresses(PCName)(0)
         Dim _NetBIOS As New System.Net.Sockets.TcpClient(_IPAddress.AddressFamily)
         Dim _TcpClientAsyncResult As IAsyncResult = _NetBIOS.BeginConnect(_IPAddress, 139, Nothing, Nothing)
         Dim _IsConnected As Boolean = _TcpClientAsyncResult.AsyncWaitHandle.WaitOne(Timeout, False)
@@ -235,8 +234,7 @@ Partial Public Class Form1
             Dim jss As New JavaScriptSerializer
 
             Dim versions As List(Of AppVolumes.Version)
-            Dim sjsonlist As String = responseData
-            sjsonlist = "[" + sjsonlist + "]"
+            Dim sjsonlist As String = "[" + responseData + "]"
 
             versions = CType(jss.Deserialize(
     sjsonlist, GetType(List(Of AppVolumes.Version))),
