@@ -452,16 +452,7 @@ Public Class dlgavlogin
                 Dim responseContent As String = responseStream.ReadToEnd
 
 
-                ' Error bodies are cut at the first colon. For {"message":"Bad password"} element
-                ' 1 is "Bad password"} and removing the last character leaves "Bad password" with
-                ' its quotes. Any text after a second colon is lost. A body with no colon, or nothing
-                ' after it, shows the exception's own message.
-                Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = exception.Message
-                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
-                    smessage = aresultmess(1)
-                    smessage = smessage.Remove(smessage.Length - 1)
-                End If
+                Dim smessage As String = ErrorBodyMessage(responseContent, exception.Message)
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
@@ -509,6 +500,21 @@ Public Class dlgavlogin
 
         Return False
 
+    End Function
+    ''' <summary>
+    ''' The message of an error body, cut at the first colon. For {"message":"Bad password"} element
+    ''' 1 is "Bad password"} and removing the last character leaves "Bad password" with its quotes.
+    ''' Any text after a second colon is lost. A body with no colon, or nothing after it, gives
+    ''' fallback, the exception's own message.
+    ''' </summary>
+    Public Shared Function ErrorBodyMessage(ByVal responseContent As String, ByVal fallback As String) As String
+        Dim aresultmess As Array = Split(responseContent, ":")
+        Dim smessage As String = fallback
+        If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
+            smessage = aresultmess(1)
+            smessage = smessage.Remove(smessage.Length - 1)
+        End If
+        Return smessage
     End Function
     Private Sub fill_dlgcert()
         dlgCert.lblIssuedBy.Text = "Issued By: " + scert.Issuer
@@ -874,14 +880,7 @@ Public Class dlgavlogin
                 Dim responseContent As String = responseStream.ReadToEnd
 
 
-                ' Same colon cut as the other error handlers: only the text between the first and
-                ' second colon is shown.
-                Dim aresultmess1 As Array = Split(responseContent, ":")
-                Dim smessage As String = exception.Message
-                If UBound(aresultmess1) > 0 AndAlso Len(aresultmess1(1)) > 0 Then
-                    smessage = aresultmess1(1)
-                    smessage = smessage.Remove(smessage.Length - 1)
-                End If
+                Dim smessage As String = ErrorBodyMessage(responseContent, exception.Message)
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
                 Return "Failed"
@@ -1100,13 +1099,7 @@ Public Class dlgavlogin
                 Dim responseContent As String = responseStream.ReadToEnd
 
 
-                ' Same colon cut as for 400 below.
-                Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = exception.Message
-                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
-                    smessage = aresultmess(1)
-                    smessage = smessage.Remove(smessage.Length - 1)
-                End If
+                Dim smessage As String = ErrorBodyMessage(responseContent, exception.Message)
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")
@@ -1117,13 +1110,7 @@ Public Class dlgavlogin
                 Dim responseContent As String = responseStream.ReadToEnd
 
 
-                ' Same colon cut as for 401 above.
-                Dim aresultmess As Array = Split(responseContent, ":")
-                Dim smessage As String = exception.Message
-                If UBound(aresultmess) > 0 AndAlso Len(aresultmess(1)) > 0 Then
-                    smessage = aresultmess(1)
-                    smessage = smessage.Remove(smessage.Length - 1)
-                End If
+                Dim smessage As String = ErrorBodyMessage(responseContent, exception.Message)
 
 
                 MsgBox("Error Logging into App Volumes Manager: " + vbCrLf + smessage, MsgBoxStyle.Exclamation, "Error")

@@ -207,15 +207,8 @@ Public Class dlgenzo
             ElseIf InStr(ex.Message, "400") > 0 Then
                 Dim stream As StreamReader = New StreamReader(ex.Response.GetResponseStream())
                 Dim content As String = stream.ReadToEnd()
-                ' This takes the text after the first colon and drops its last character. For
-                ' example, {"message":"Bad"} yields "Bad" with its quotes kept. A body with no
-                ' colon, or nothing after it, shows the exception's own message.
-                Dim parts As Array = Split(content, ":")
-                Dim message As String = ex.Message
-                If UBound(parts) > 0 AndAlso Len(parts(1)) > 0 Then
-                    message = parts(1)
-                    message = message.Remove(message.Length - 1)
-                End If
+                ' The text after the first colon, as in dlgavlogin's error handlers.
+                Dim message As String = dlgavlogin.ErrorBodyMessage(content, ex.Message)
                 MsgBox("Error Logging into App Volumes Manager: " & vbNewLine & message, MsgBoxStyle.Exclamation, "Error")
                 Return "Failed"
             Else
